@@ -2,7 +2,6 @@ Partial Public Class fPrg
     Inherits System.Windows.Forms.Form
 
     Private WithEvents grd As mClasses.cGRD
-    Private WithEvents trw2 As mClasses.cTRW
 
     ''' <summary>
     ''' Entry 0 is always the text box's own colours, so row n of eol_cat (ordered by id) lands at

@@ -350,7 +350,7 @@ Partial Public Class fPrg
                 aBTN(ix).Image = My.Resources.ax16_pin
                 aBTN(ix).DisplayStyle = ToolStripItemDisplayStyle.ImageAndText
 
-                Dim cmd As New OleDbCommand("SELECT obj_cmd.txt, obj_cmd.cmd, obj_cmd.obj_ord FROM (pnl_cmd INNER JOIN obj_cmd ON pnl_cmd.cmd=obj_cmd.id) WHERE pnl_cmd.pnl=" & myComm.Prg(0).ToString & " AND pnl_cmd.obj=? and ob=1 ORDER BY obj_cmd.obj_ord", myCfg.cnMain)
+                Dim cmd As New OleDbCommand("SELECT obj_cmd.txt, obj_cmd.cmd, obj_cmd.obj_ord FROM (pnl_cmd INNER JOIN obj_cmd ON pnl_cmd.cmd=obj_cmd.id) WHERE pnl_cmd.pnl=" & myComm.Prg(0).ToString & " AND pnl_cmd.obj=? and ob=1 ORDER BY obj_cmd.obj_ord", cnMain)
                 cmd.Parameters.AddWithValue("@obj", aParam(1))
                 Dim rec As OleDbDataReader = cmd.ExecuteReader
                 ' The pinned button goes on the toolbar only when the family has commands for this

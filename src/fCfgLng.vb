@@ -1,0 +1,31 @@
+Public Class fCfgLng
+    ' Scelta della lingua al primo avvio: salvata in cfg/lang.txt e in myCfg.SoftwareLanguage
+
+    Private Sub fCfgLng_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' I testi vengono dal modello: il database principale non ha ancora la tabella txt piena
+        Dim cn As Data.OleDb.OleDbConnection = Nothing
+        mEnvironment.OpenConnection(IO.Path.Combine(myCfg.DirSys, mMain.cDB_Sys), cn)
+        For Each c As Control In Controls
+            If c.Text Like "####*" Then c.Text = GetTxtSys(Val(c.Text), cn, c.Text.Substring(4).Trim)
+        Next
+        Me.Text = GetTxtSys(Val(Me.Text), cn, Me.Text.Substring(4).Trim)
+        mEnvironment.EraseConnection(cn, False)
+        cmb.Items.AddRange({LingueSW.ITA, LingueSW.ENG})
+        cmb.SelectedItem = If(myCfg.SoftwareLanguage = LingueSW.ENG, LingueSW.ENG, LingueSW.ITA)
+    End Sub
+    ' testo in tutte le lingue, per chi non ha ancora scelto
+    Private Function GetTxtSys(ByVal id As Long, ByVal cn As Data.OleDb.OleDbConnection, ByVal def As String) As String
+        If IsNothing(cn) Then Return def
+        Dim cmd As New Data.OleDb.OleDbCommand("SELECT it, en FROM txtsys WHERE id=?", cn)
+        cmd.Parameters.AddWithValue("@id", id)
+        Dim rd As Data.OleDb.OleDbDataReader = cmd.ExecuteReader
+        If rd.Read Then def = rd("it") & " / " & rd("en")
+        rd.Close() : cmd.Dispose()
+        Return def
+    End Function
+
+    Private Sub fCfgLng_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        myCfg.SoftwareLanguage = cmb.SelectedItem
+        mCfg.Set_CfgLanguage(myCfg.DirSys, myCfg.SoftwareLanguage)
+    End Sub
+End Class

@@ -1,0 +1,210 @@
+-- Database modello obsys.mdb (SQLite): sqlite3 app/system/obsys.mdb < system/obsys.sql
+-- Al primo avvio viene copiato in archive/obmain.mdb; mMain.AllineaDati allinea il principale a questo.
+BEGIN;
+-- Flag di allineamento: AllineaDati lo porta a 1 a fine lavoro
+CREATE TABLE opt (upg SMALLINT);
+INSERT INTO opt VALUES (0);
+-- Testi della lingua in uso (LanguageImport li copia da txtsys)
+CREATE TABLE txt (id INTEGER, txt VARCHAR(255));
+-- Anagrafiche
+CREATE TABLE impianti (id INTEGER, name VARCHAR(255), idr INTEGER, del SMALLINT, p1 VARCHAR(255), p2 VARCHAR(255), p3 VARCHAR(255), p4 VARCHAR(255));
+-- id 0: i prg in archive/pnl danno Val("pnl") = 0 come id impianto
+INSERT INTO impianti VALUES (0,'',0,0,'','','',''),(1,'',0,0,'','','','');
+CREATE TABLE rubrica (id INTEGER, name VARCHAR(255), lvl VARCHAR(255), del SMALLINT, to0 VARCHAR(255), gsm VARCHAR(255), email VARCHAR(255));
+CREATE TABLE att (id INTEGER, del SMALLINT, dt0 VARCHAR(255), p0 SMALLINT, p1 SMALLINT, p2 SMALLINT, p3 SMALLINT, p4 SMALLINT, p5 SMALLINT, p6 SMALLINT, p7 SMALLINT);
+CREATE TABLE rec (id INTEGER, status SMALLINT);
+CREATE TABLE mdm (id INTEGER, txt VARCHAR(255));
+CREATE TABLE eolgroup (id INTEGER, txt VARCHAR(255));
+CREATE TABLE rpt (id INTEGER, ideolgroup INTEGER, idr INTEGER, idI INTEGER);
+-- Centrali
+CREATE TABLE pnl_serie (id INTEGER, txt VARCHAR(255), cpy VARCHAR(255), cvt SMALLINT);
+INSERT INTO pnl_serie VALUES (1,'AX','AX',0);
+CREATE TABLE pnl (id INTEGER, txt VARCHAR(255), serie INTEGER, sz INTEGER, mw SMALLINT, cpy VARCHAR(255), fw SMALLINT, chkv SMALLINT, chkvv SMALLINT);
+INSERT INTO pnl VALUES (41,'AX41',1,1024,0,'AX',0,0,0);
+-- Oggetti (righe della centrale 41 aggiunte a parte)
+CREATE TABLE img (id INTEGER, img VARCHAR(255), cpy VARCHAR(255));
+CREATE TABLE obj (id INTEGER, obj VARCHAR(255), ord INTEGER, txt VARCHAR(255), lng1 INTEGER, img1 INTEGER);
+CREATE TABLE pnl_obj (id INTEGER, pnl INTEGER, obj VARCHAR(255), maxi INTEGER, tbl INTEGER, nb INTEGER, sb INTEGER, sb_2 INTEGER, offset INTEGER, ob SMALLINT);
+CREATE TABLE obj_cmd (id INTEGER, obj VARCHAR(255), obj_ord INTEGER, cmd INTEGER, txt VARCHAR(255));
+CREATE TABLE pnl_cmd (id INTEGER, pnl INTEGER, obj VARCHAR(255), cmd INTEGER, ob SMALLINT);
+CREATE TABLE obj_sts (id INTEGER, obj VARCHAR(255), obj_ord INTEGER, txt VARCHAR(255));
+CREATE TABLE obj_map (id INTEGER, obj VARCHAR(255), obj_ord INTEGER, txt VARCHAR(255));
+CREATE TABLE obj_sty (id INTEGER, obj VARCHAR(255), cpy VARCHAR(255));
+-- senza id: AllineaDati copia tutte le colonne tranne id
+CREATE TABLE obj_sty_sts (sty INTEGER, sts INTEGER, img VARCHAR(255));
+CREATE TABLE tbl (id INTEGER, idp INTEGER, lng INTEGER, txt VARCHAR(255));
+CREATE TABLE tblcalc (id INTEGER, idp INTEGER);
+-- Eventi
+CREATE TABLE eol (id INTEGER, cat INTEGER, prot INTEGER, obj VARCHAR(255), ob SMALLINT, code_att VARCHAR(255), txt VARCHAR(255));
+CREATE TABLE eol_cat (id INTEGER, txt VARCHAR(255), backcolor VARCHAR(255), forecolor VARCHAR(255));
+INSERT INTO eol_cat VALUES (1,'Allarmi','#E5373F','#FFFFFF'),(2,'Tecnici','#FFA500','#000000'),(3,'ON/OFF','#1E90FF','#FFFFFF'),
+(4,'Autotest','#808080','#FFFFFF'),(5,'Vari','#FFFFFF','#000000'),(6,'Codici','#008000','#FFFFFF'),(7,'Ripristini','#ADD8E6','#000000');
+CREATE TABLE eol_pro (id INTEGER, txt VARCHAR(255));
+INSERT INTO eol_pro VALUES (0,'Task'),(1,'Log'),(4,'SMS');
+-- Tutti i testi in italiano e inglese
+CREATE TABLE txtsys (id INTEGER PRIMARY KEY, it VARCHAR(255), en VARCHAR(255));
+INSERT INTO txtsys VALUES
+(3,'Password','Password'),
+(4,'OK','OK'),
+(5,'Annulla','Cancel'),
+(6,'Informazioni su','About'),
+(9,'Attenzione: questo programma è protetto dalle leggi sul diritto d''autore.','Warning: this program is protected by copyright law.'),
+(12,'File','File'),
+(14,'Connessione su USB','USB connection'),
+(21,'Trova successivo','Find next'),
+(23,'Nuovo','New'),
+(24,'Modifica','Edit'),
+(25,'Copia','Copy'),
+(26,'Elimina','Delete'),
+(29,'Trova','Find'),
+(30,'Visualizza','View'),
+(40,'Chiudi','Close'),
+(45,'Files di programmazione','Programming files'),
+(47,'Analisi di sistema (*.pr_)','System analysis (*.pr_)'),
+(49,'Dimensione','Size'),
+(50,'Ultima modifica','Last modified'),
+(62,'Crea copia','Create copy'),
+(63,'Nome utente','User name'),
+(69,'Rinomina','Rename'),
+(70,'Centrale','Control panel'),
+(71,'Albero di programmazione','Programming tree'),
+(72,'Pannello interattivo','Interactive panel'),
+(100,'Sistema','System'),
+(105,'Porta COM','COM port'),
+(119,'Salva','Save'),
+(124,'Incolla','Paste'),
+(154,'Ingressi','Inputs'),
+(197,'Utente','User'),
+(333,'Riavvio','Restart'),
+(428,'Interrompi operazione','Stop operation'),
+(507,'Avvia connessione','Start connection'),
+(508,'Chiama centrale per telegestione','Call control panel for remote management'),
+(509,'Interrompi connessione','Stop connection'),
+(511,'Chiama centrale per scarico della memoria','Call control panel to download the memory'),
+(512,'Invia programmazione','Send programming'),
+(513,'Invia programmazione (no codici)','Send programming (no codes)'),
+(514,'Ricevi programmazione','Receive programming'),
+(515,'Scarica memoria eventi','Download event memory'),
+(516,'Attendi chiamata','Wait for call'),
+(517,'Imposta data/ora','Set date/time'),
+(536,'Attiva','Activate'),
+(537,'Disattiva','Deactivate'),
+(625,'Avvia','Start'),
+(626,'Interrompi','Stop'),
+(652,'Verifica versione fw','Checking firmware version'),
+(663,'Elimina tutto','Delete all'),
+(694,'Filtra','Filter'),
+(718,'Disconnettersi dalla centrale?','Disconnect from the control panel?'),
+(723,'Salvare le modifiche?','Save the changes?'),
+(725,'Eliminare gli elementi selezionati?','Delete the selected items?'),
+(726,'Nome utente o password errati','Wrong user name or password'),
+(727,'Il file non esiste','The file does not exist'),
+(728,'Applicare a tutte le celle selezionate?','Apply to all selected cells?'),
+(730,'Nessun elemento trovato','No item found'),
+(732,'Connessione in corso...','Connecting...'),
+(733,'Connessione stabilita','Connected'),
+(734,'Timeout...','Timeout...'),
+(739,'Connessione fallita','Connection failed'),
+(740,'Connessione interrotta','Connection lost'),
+(741,'Riconoscimento codice in corso...','Checking code...'),
+(742,'Codice riconosciuto','Code recognised'),
+(743,'Codice non riconosciuto','Code not recognised'),
+(751,'Dati non validi','Invalid data'),
+(752,'Variazioni di stato','Status changes'),
+(754,'Ricevuta programmazione termostato','Thermostat programming received'),
+(755,'Ricevuto evento','Event received'),
+(756,'Ricevuto valore analogico','Analogue value received'),
+(757,'Download programmazione in corso...','Downloading programming...'),
+(758,'Ricevuto blocco di programmazione','Programming block received'),
+(759,'Download memoria eventi in corso...','Downloading event memory...'),
+(760,'Download memoria eventi completato','Event memory download completed'),
+(761,'Invio programmazione in corso...','Sending programming...'),
+(763,'Trasferimento programmazione completato','Programming transfer completed'),
+(784,'Interrompi invio programmazione','Stop sending programming'),
+(786,'Interrompi ricezione prg','Stop receiving programming'),
+(788,'Stop memoria','Stop memory'),
+(816,'Il file appartiene a una centrale non gestita da questo programma','The file belongs to a control panel this program does not handle'),
+(845,'Richiesta di chiusura','Close requested'),
+(879,'Aggiornamento in corso','Updating'),
+(909,'Inviato comando','Command sent'),
+(1204,'Apri','Open'),
+(1236,'Invia blocco programmazione','Send programming block'),
+(1237,'Ricevi blocco programmazione','Receive programming block'),
+(1271,'Non connesso','Not connected'),
+(1290,'Indietro','Back'),
+(1331,'Elenco impianti','System list'),
+(1366,'Allineamento dati tabella','Aligning table data'),
+(1373,'Importazione testi...','Importing texts...'),
+(1390,'Memorie eventi (*.mem)','Event memories (*.mem)'),
+(1445,'GESTIONE RISORSE','RESOURCE MANAGEMENT'),
+(1454,'Associazioni funzione','Function associations'),
+(1738,'Programmazione','Programming'),
+(1747,'Seleziona tutti','Select all'),
+(1748,'Deseleziona tutti','Deselect all'),
+(1755,'Programmazione predefinita','Default programming'),
+(1768,'Dettagli','Details'),
+(1775,'Seleziona elementi','Select items'),
+(1776,'Altri documenti (*.*)','Other documents (*.*)'),
+(1777,'Pannello','Panel'),
+(1778,'Log di comunicazione','Communication log'),
+(1782,'Inviare la programmazione alla centrale?','Send the programming to the control panel?'),
+(1832,'Ricevuto stato 1','Status 1 received'),
+(1833,'Ricevuto stato 2','Status 2 received'),
+(1834,'Ricevuto stato','Status received'),
+(1934,'Ricezione interrotta','Reception stopped'),
+(1935,'Invio programmazione interrotto','Programming send stopped'),
+(1965,'Invio file xml interrotto','XML file send stopped'),
+(1971,'Simula codice utente su tastiera','Simulate user code on keypad'),
+(1972,'Simula codice utente su lettore di prossimità','Simulate user code on proximity reader'),
+(1973,'Test comunicazione (autotest)','Communication test (self-test)'),
+(1974,'Comandi di test','Test commands'),
+(1995,'Invio file audio completato','Audio file send completed'),
+(1996,'Invio file audio interrotto','Audio file send stopped'),
+(1997,'Download file audio completato','Audio file download completed'),
+(1998,'Download file audio interrotto','Audio file download stopped'),
+(1999,'Invio file audio in corso...','Sending audio file...'),
+(2010,'Download file audio in corso...','Downloading audio file...'),
+(2027,'Walk test','Walk test'),
+(2028,'Stop walk test','Stop walk test'),
+(2044,'Manuale non trovato','Manual not found'),
+(2050,'Reset a default','Reset to default'),
+(2057,'Avvio ricezione','Receiving started'),
+(2071,'Dispositivi di campo','Field devices'),
+(2093,'Visualizza solo elementi programmati','Show programmed items only'),
+(2096,'Il file di programmazione appartiene a un''altra centrale','The programming file belongs to another control panel'),
+(2386,'Verifica modello centrale','Checking control panel model'),
+(2387,'Invio FW completato','Firmware send completed'),
+(2388,'Invio FW interrotto','Firmware send stopped'),
+(2389,'Invio FW in corso...','Sending firmware...'),
+(2390,'Comunicazione','Communication'),
+(2395,'Modello centrale non corretto','Wrong control panel model'),
+(2396,'Modello o versione della centrale non corretti','Wrong control panel model or version'),
+(2417,'Invio file xml completato','XML file send completed'),
+(2418,'Invio file xml in corso...','Sending XML file...'),
+(2419,'Autenticazione SSL fallita','SSL authentication failed'),
+(2420,'Verifica del certificato server','Checking server certificate'),
+(2484,'Escludi','Bypass'),
+(2485,'Includi','Include'),
+(2966,'Ripetuto comando','Command repeated'),
+(2967,'Ripetuto comando','Command repeated'),
+(2968,'Ripetuto comando','Command repeated'),
+(2969,'Ripetuto comando','Command repeated'),
+(2970,'Avvio comunicazione','Communication started'),
+(2997,'Ripristino di emergenza','Emergency recovery'),
+(2998,'Per il ripristino di emergenza di una centrale seguire i passi sottoindicati','To recover a control panel in an emergency, follow the steps below'),
+(2999,'Predisporre la centrale per l''aggiornamento','Set the control panel up for the update'),
+(3025,'Versione','Version'),
+(3035,'Collegare la centrale al PC con il cavo USB','Connect the control panel to the PC with the USB cable'),
+(3036,'Scegliere il file del firmware e premere Avvia','Choose the firmware file and press Start'),
+(3042,'N° elementi','No. of items'),
+(3043,'Pulisci monitor','Clear monitor'),
+(3054,'Comando non disponibile','Command not available'),
+(3100,'non esiste','does not exist'),
+(3128,'Acquisisci telecomando','Learn remote control'),
+(3130,'Esiste già un file con questo nome','A file with this name already exists'),
+(9001,'Lingua','Language'),
+(9002,'Scegli la lingua','Choose the language'),
+(9003,'OK','OK'),
+(9004,'Italiano','Italiano'),
+(9005,'English','English');
+COMMIT;
