@@ -32,12 +32,12 @@ Partial Class fCfgLng
         Me.cmb.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmb.Location = New System.Drawing.Point(12, 40)
         Me.cmb.Name = "cmb"
-        Me.cmb.Size = New System.Drawing.Size(200, 21)
+        Me.cmb.Size = New System.Drawing.Size(260, 21)
         '
         'btnOK
         '
         Me.btnOK.DialogResult = System.Windows.Forms.DialogResult.OK
-        Me.btnOK.Location = New System.Drawing.Point(137, 75)
+        Me.btnOK.Location = New System.Drawing.Point(197, 75)
         Me.btnOK.Name = "btnOK"
         Me.btnOK.Size = New System.Drawing.Size(75, 23)
         Me.btnOK.Text = "OK"
@@ -45,7 +45,7 @@ Partial Class fCfgLng
         'fCfgLng
         '
         Me.AcceptButton = Me.btnOK
-        Me.ClientSize = New System.Drawing.Size(224, 110)
+        Me.ClientSize = New System.Drawing.Size(284, 110)
         Me.Controls.Add(Me.lbl)
         Me.Controls.Add(Me.cmb)
         Me.Controls.Add(Me.btnOK)

@@ -9,9 +9,11 @@ Public Class fCfgLng
             If c.Text Like "####*" Then c.Text = GetTxtSys(Val(c.Text), cn, c.Text.Substring(4).Trim)
         Next
         Me.Text = GetTxtSys(Val(Me.Text), cn, Me.Text.Substring(4).Trim)
+        ' voci "codice - nome" (testi 9004, 9005)
+        cmb.Items.Add(LingueSW.ITA & " - " & GetTxtSys(9004, cn, "").Split("/")(0).Trim)
+        cmb.Items.Add(LingueSW.ENG & " - " & GetTxtSys(9005, cn, "").Split("/")(0).Trim)
         mEnvironment.EraseConnection(cn, False)
-        cmb.Items.AddRange({LingueSW.ITA, LingueSW.ENG})
-        cmb.SelectedItem = If(myCfg.SoftwareLanguage = LingueSW.ENG, LingueSW.ENG, LingueSW.ITA)
+        cmb.SelectedIndex = If(myCfg.SoftwareLanguage = LingueSW.ENG, 1, 0)
     End Sub
     ' testo in tutte le lingue, per chi non ha ancora scelto
     Private Function GetTxtSys(ByVal id As Long, ByVal cn As Data.OleDb.OleDbConnection, ByVal def As String) As String
@@ -25,7 +27,7 @@ Public Class fCfgLng
     End Function
 
     Private Sub fCfgLng_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        myCfg.SoftwareLanguage = cmb.SelectedItem
+        myCfg.SoftwareLanguage = Strings.Left(cmb.SelectedItem, 2)
         mCfg.Set_CfgLanguage(myCfg.DirSys, myCfg.SoftwareLanguage)
     End Sub
 End Class

@@ -159,7 +159,7 @@ Module mEnvironment
     ''' </summary>
     Function CheckDemoVersion(ByVal cfg As tCfg) As Boolean
         If cfg.SoftwareVersionID >= 0 Then Return False
-        MsgBox("Demo", MsgBoxStyle.Information, cfg.SoftwareName)
+        MsgBox(GetTXT(9010, cnMain), MsgBoxStyle.Information, cfg.SoftwareName)
         Return True
     End Function
 #End Region

@@ -208,3 +208,5 @@ INSERT INTO txtsys VALUES
 (9004,'Italiano','Italiano'),
 (9005,'English','English');
 COMMIT;
+INSERT INTO txtsys VALUES (9100,'Esci','Exit'),(9101,'Barre strumenti unite','Merged toolbars'),(9102,'Dimensione icone','Icon size');
+INSERT INTO txtsys VALUES (9010,'Versione dimostrativa: collegamento alla centrale non disponibile','Demo version: the link to the panel is not available');
