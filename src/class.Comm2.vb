@@ -339,6 +339,7 @@ Public Class cComm2
         Dim f() As Byte = MakeFrame(seq, cmd, data), err As Integer
         If cmd <> eFrm.POLL Then LogId(eLogId.Waited, "TX " & cmd.ToString & " " & f.Length.ToString)
         For t As Integer = 1 To tries
+            If t > 1 And bStop And cmd <> eFrm.BYE Then Exit For ' fermato: niente ripetizioni
             If t > 1 Then Log(34 + t, " " & cmd.ToString) ' 36 to 39: ripetizioni
             rx.Clear()
             Send(f)

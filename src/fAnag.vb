@@ -192,6 +192,8 @@ Public Class fAnag
         Next
     End Sub
     Private Sub fAnag_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' F5/F2 arrivano a fAnag_KeyDown anche con il fuoco sulla lista
+        KeyPreview = True
         Set_Toolbar_Size(tlb, myCfgGeneral.icon_size)
         Set_Toolbar_MDI(tlb, myCfgGeneral.mdi)
 
@@ -385,6 +387,8 @@ Public Class fAnag
     ''' the whole list without a filter.
     ''' </summary>
     Private Sub FSW_Changed(sender As Object, e As IO.FileSystemEventArgs) Handles FSW.Changed
+        ' una ricarica durante la modifica del nome la annullerebbe (New copia il file e poi la avvia)
+        If lsw.LabelEdit Then Exit Sub
         LSW_LoadFiles()
     End Sub
 

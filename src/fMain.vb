@@ -3,19 +3,31 @@ Public Class fMain
     Private Sub fMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         GetAllTXT(Me, Nothing, cnMain)
         Text = myCfg.SoftwareName
-        mnuMDI.Checked = myCfgGeneral.mdi <> 0
+        ' unite = True (-1): Set_Toolbar_MDI nasconde la barra del figlio con Not mdi
+        mnuMDI.Checked = myCfgGeneral.mdi <> 0 : myCfgGeneral.mdi = CInt(mnuMDI.Checked)
         Set_Toolbar_Size(tlb, myCfgGeneral.icon_size)
         Set_MDI(myCfgGeneral.mdi)
     End Sub
 
     ''' <summary>
-    ''' Il figlio attivo porta nel principale il suo menu (sempre) e la sua barra (se unite);
-    ''' senza figli restano solo le voci del principale.
+    ''' Il menu del figlio attivo si unisce da se' (MainMenuStrip), la sua barra qui (se unite).
     ''' </summary>
     Private Sub fMain_MdiChildActivate(sender As Object, e As EventArgs) Handles Me.MdiChildActivate
-        ToolStripManager.RevertMerge(tlb) : ToolStripManager.RevertMerge(mnu)
-        If ActiveMdiChild IsNot Nothing AndAlso ActiveMdiChild.MainMenuStrip IsNot Nothing Then ToolStripManager.Merge(ActiveMdiChild.MainMenuStrip, mnu)
+        Dim f As Form = ActiveMdiChild
+        If f IsNot Nothing Then RemoveHandler f.FormClosing, AddressOf MdiChild_FormClosing : AddHandler f.FormClosing, AddressOf MdiChild_FormClosing
         Set_MainMenu_MDI(myCfgGeneral.mdi) : Set_MainToolbar_MDI(myCfgGeneral.mdi)
+    End Sub
+    ' le voci tornano al figlio prima che si chiuda (Mono non rinnova MdiChildActivate per l'ultimo);
+    ' il suo FormClosing, gia' eseguito, puo' aver annullato la chiusura
+    Private Sub MdiChild_FormClosing(sender As Object, e As FormClosingEventArgs)
+        If Not e.Cancel Then RevertTlb()
+    End Sub
+    ' RevertMerge di una barra non unita: .NET da' False, Mono solleva ArgumentNullException
+    Private Sub RevertTlb()
+        Try
+            ToolStripManager.RevertMerge(tlb)
+        Catch ex As ArgumentNullException
+        End Try
     End Sub
 
     Private Sub mnuAnag_Click(sender As Object, e As EventArgs) Handles mnuAnag.Click, btnAnag.Click
@@ -25,7 +37,7 @@ Public Class fMain
         Using f As New fFW : f.ShowDialog(Me) : End Using
     End Sub
     Private Sub mnuAbout_Click(sender As Object, e As EventArgs) Handles mnuAbout.Click, btnAbout.Click
-        ' modeless: fAbout si chiude da sola quando perde il fuoco
+        ' non modale: fAbout si chiude da se' quando perde il fuoco
         fAbout.Show()
     End Sub
     Private Sub mnuCloseMdiChild_Click(sender As Object, e As EventArgs) Handles mnuCloseMdiChild.Click
@@ -36,9 +48,9 @@ Public Class fMain
     End Sub
 
     Private Sub mnuMDI_Click(sender As Object, e As EventArgs) Handles mnuMDI.Click
-        myCfgGeneral.mdi = If(mnuMDI.Checked, 1, 0)
+        myCfgGeneral.mdi = CInt(mnuMDI.Checked)
         ' le voci unite tornano alla barra del figlio prima che riappaia
-        ToolStripManager.RevertMerge(tlb)
+        RevertTlb()
         Set_MDI(myCfgGeneral.mdi) : Set_TLB(myCfgGeneral.icon_size, myCfgGeneral.mdi)
         Set_CfgGeneral(myCfg.DirSys, myCfgGeneral)
     End Sub

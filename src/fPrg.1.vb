@@ -1,10 +1,97 @@
 Partial Public Class fPrg
 
+    ''' <summary>
+    ''' Una riga per ogni riga struct LST del nodo idP (maxi righe, ix 1..maxi, se maxi &gt; 0; una con
+    ''' ix 0 altrimenti): etichetta nella colonna 0, valore nella colonna 1 con i tag di LoadData_AsGrid.
+    ''' </summary>
     Private Sub LoadData_AsList(ByVal idP As Long, ByVal ixP As Integer, ByVal cn As OleDb.OleDbConnection, ByVal buf As List(Of Byte), ByVal g As mClasses.cGRD)
-        Throw New NotImplementedException("Program editor: panel 41's data, the trees, the grid, editing values, saving")
+        Dim cm As New OleDb.OleDbCommand("SELECT * FROM struct WHERE del=0 AND idp=? AND view2=? AND adv<=? ORDER BY ord", cn)
+        cm.Parameters.AddWithValue("@idp", idP)
+        cm.Parameters.AddWithValue("@view2", DataExchangeMode.LST)
+        cm.Parameters.AddWithValue("@adv", myCfgPrg.prg_adv)
+        Dim rd As OleDb.OleDbDataReader = cm.ExecuteReader
+        ' colonne aggiunte fuori da ColumnHeaderSelect, come in LoadData_AsGrid
+        g.SelectionMode = DataGridViewSelectionMode.CellSelect
+        If rd.HasRows Then g.Columns.Add("", "") : g.Columns.Add("", "")
+        Do While rd.Read
+            For i As Integer = If(rd("maxi") = 0, 0, 1) To rd("maxi")
+                Dim r As Integer = g.Rows.Add
+                Dim c0 As DataGridViewCell = g.Rows(r).Cells(0), c1 As DataGridViewCell = g.Rows(r).Cells(1)
+                c0.Value = GetItemLabel(i, rd, buf)
+                SetParameter(c0.Tag, "id:", rd("id").ToString)
+                SetParameter(c0.Tag, "ix:", i.ToString)
+                If rd("adv") > 0 Then c0.Style.ForeColor = AdvColor
+                If Not IsDBNull(rd("tblcalc2")) Then
+                    If rd("tblcalc2") > 1 AndAlso CheckCalcValue(i, rd("tblcalc2"), cn, buf) Then g.Rows(r).DefaultCellStyle.ForeColor = SystemColors.GrayText
+                End If
+                Dim v As String
+                If rd("nb") = 0 And rd("mb") = 0 And Not IsDBNull(rd("tblcalc")) Then
+                    v = Trim(Prg_GetValueCalc(i, rd("tblcalc"), cn, buf))
+                Else
+                    v = Trim(Prg_GetValue(i, ixP, rd, cn, buf))
+                End If
+                ' type 5: unita' dalla riga type2 (0: 1) sopra
+                Dim tg As String = ""
+                If rd("type") = 5 Then tg = g.Rows(r - Math.Max(1, CInt(rd("type2")))).Cells(1).Tag
+                c1.Value = Prg_GetFormattedValue(v, tg, buf, rd, cn)
+                If rd("type") = 1 And (rd("tbl") = 1 Or rd("tbl") = 3 Or rd("tbl") = 5) Then c1.Value = StrDup(v.Length, "*")
+                SetParameter(c1.Tag, "id:", rd("id").ToString)
+                SetParameter(c1.Tag, "ix:", i.ToString)
+                SetParameter(c1.Tag, "ixp:", ixP.ToString)
+                SetParameter(c1.Tag, "value:", v)
+                SetParameter(c1.Tag, "type:", rd("type"))
+                SetParameter(c1.Tag, "type2:", rd("type2"))
+                SetParameter(c1.Tag, "tbl:", rd("tbl"))
+                ' colori dell'intestazione: cella non modificabile (EditData)
+                If rd("type") = 0 Or rd("locked") = 1 Then
+                    c1.Style.BackColor = g.ColumnHeadersDefaultCellStyle.BackColor
+                    c1.Style.ForeColor = g.ColumnHeadersDefaultCellStyle.ForeColor
+                End If
+            Next
+        Loop
+        rd.Close()
+        cm.Dispose()
+        If g.Columns.Count = 0 Then Exit Sub
+        g.Columns(0).DefaultCellStyle = g.ColumnHeadersDefaultCellStyle
+        g.Columns(0).AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
+        g.Columns(1).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+        g.Columns(0).SortMode = DataGridViewColumnSortMode.NotSortable
+        g.Columns(1).SortMode = DataGridViewColumnSortMode.NotSortable
     End Sub
+
+    ''' <summary>
+    ''' Lista di spunta della cella corrente: la riga tbl della sua scelta (idp=tbl, map=valore) con maxi
+    ''' voci, ciascuna un bit del nodo (o della riga) corrente; nascosta per le altre celle.
+    ''' </summary>
     Private Sub LoadData_Lsw()
-        Throw New NotImplementedException("Program editor: panel 41's data, the trees, the grid, editing values, saving")
+        sp2.Panel2Collapsed = True
+        Dim c As DataGridViewCell = grd.CurrentCell
+        If IsNothing(c) Then Exit Sub
+        If c.ColumnIndex = 0 Then Exit Sub
+        Dim cm As New OleDb.OleDbCommand("SELECT * FROM tbl WHERE idp=? AND map=? AND maxi>0", myCN)
+        cm.Parameters.AddWithValue("@idp", Val(GetParameter(c.Tag, "tbl:")))
+        cm.Parameters.AddWithValue("@map", Val(GetParameter(c.Tag, "value:")))
+        Dim rd As OleDb.OleDbDataReader = cm.ExecuteReader
+        If rd.Read Then
+            ' stesso indice di lsw_ItemCheck
+            Dim ix As Integer = Val(GetParameter(c.Tag, "ix:"))
+            If trw2.Nodes.Count > 0 Then ix = Val(GetParameter(trw2.SelectedNode.Tag, "ix:"))
+            LoadingData = True
+            lsw.BeginUpdate()
+            lsw.Items.Clear()
+            For i As Integer = 1 To rd("maxi")
+                Dim s As String = Prg_GetObjTxt2(rd("obj"), i, myComm.Prg, "obj")
+                Dim it As ListViewItem = lsw.Items.Add(Format(i, "00") & If(s = "", "", " - " & s))
+                it.Checked = Prg_GetValue(i, ix, rd, myCN, myComm.Prg) = Chr(164)
+                it.Font = If(it.Checked, myCfgDrawing.FontBold, myCfgDrawing.Font)
+            Next
+            lsw.EndUpdate()
+            lbl.Text = lbl.Tag & ": " & c.Value
+            sp2.Panel2Collapsed = False
+            LoadingData = False
+        End If
+        rd.Close()
+        cm.Dispose()
     End Sub
     Private Function LoadObjects(ByVal family As String, ByVal lsw As ListView) As Integer
         Throw New NotImplementedException("Program editor: menu trees, object panels and radio boxes")

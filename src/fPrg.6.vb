@@ -411,15 +411,15 @@ Partial Public Class fPrg
 
             If (lg <> sz) Then
                 'rimuovo le programmazioni se il file ha più comandi aggiunti
-                myComm.Prg.RemoveRange(sz, myComm.Prg.Count - sz)
+                If (lg > sz) Then myComm.Prg.RemoveRange(sz, myComm.Prg.Count - sz)
 
-                'copio le programmazioni se il file ne ha meno
+                'completo dal programma predefinito il file più corto (pnl più vecchi)
                 If (lg < sz) Then
                     p = Path.Combine(myCfg.DirSys, myComm.Prg(0).ToString & ".prg")
                     buf = File.ReadAllBytes(p)
 
-                    For i As Long = lg To (myComm.Prg.Count - 1)
-                        myComm.Prg(i) = buf(i)
+                    For i As Long = lg To (sz - 1)
+                        myComm.Prg.Add(buf(i))
                     Next i
                 End If
 

@@ -99,7 +99,7 @@ Public Module mConst
         Return f.ToArray
     End Function
     ' Toglie da buf la prima trama valida e ne rende SEQ, CMD, DATI; Nothing se manca ancora.
-    ' err: 1 se e' stata scartata una trama guasta, 2 se troppo lunga.
+    ' err (se era 0): 1 se e' stata scartata una trama guasta, 2 se troppo lunga.
     Public Function TakeFrame(buf As List(Of Byte), ByRef err As Integer) As Byte()
         Do
             Dim i As Integer = buf.IndexOf(STX)
@@ -108,7 +108,8 @@ Public Module mConst
             If buf.Count < 3 Then Return Nothing
             Dim n As Integer = buf(1) + buf(2) * 256
             If n < 2 Or n > MAXLEN Then
-                buf.RemoveAt(0) : err = If(n > MAXLEN, 2, 1) : Continue Do
+                buf.RemoveAt(0) : If err = 0 Then err = If(n > MAXLEN, 2, 1)
+                Continue Do
             End If
             If buf.Count < n + 5 Then Return Nothing
             If Crc16(buf, 3, n) = buf(3 + n) + buf(4 + n) * 256 Then
@@ -116,7 +117,7 @@ Public Module mConst
                 buf.RemoveRange(0, n + 5)
                 Return body
             End If
-            buf.RemoveAt(0) : err = 1
+            buf.RemoveAt(0) : If err = 0 Then err = 1
         Loop
     End Function
 End Module

@@ -164,7 +164,13 @@ Module mEnvironment
     End Function
 #End Region
 
+    ''' <summary>
+    ''' Nome dell'oggetto ix nel programma: nb caratteri (Latin-1, 0 come spazio) da sb + (ix-1)*offset,
+    ''' senza spazi ai lati.
+    ''' </summary>
     Function Prg_GetObjTxt(ByVal ix As Integer, ByVal tbl As Object, ByVal nb As Object, ByVal sb As Object, ByVal offset As Object, ByVal prg As Object) As String
-        Throw New NotImplementedException("Program editor: panel 41's data, the trees, the grid, editing values, saving")
+        Dim s As String = "", p As Integer = sb + (ix - 1) * offset
+        For j As Integer = 0 To nb - 1 : s &= If(prg(p + j) = 0, " ", ChrW(prg(p + j))) : Next
+        Return s.Trim
     End Function
 End Module

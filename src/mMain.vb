@@ -605,6 +605,8 @@ Module mMain
     ''' mdi is used as a Boolean, and non-zero means child toolbars are merged into the main one.
     ''' </summary>
     Sub Set_MainToolbar_MDI(ByVal mdi As Integer)
+        ' Mono: RevertMerge throws when the main toolbar holds no merge yet
+        On Error Resume Next
         fMain.tlb.Visible = mdi
         '
         If IsNothing(fMain.ActiveMdiChild) = False And mdi Then

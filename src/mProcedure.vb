@@ -25,7 +25,16 @@ Module mProcedure
         Return s
     End Function
 
+    ''' <summary>
+    ''' Nome dell'oggetto ix della famiglia obj: la riga pnl_obj della centrale prg(0) il cui campo
+    ''' sField vale obj; "" senza riga.
+    ''' </summary>
     Function Prg_GetObjTxt2(ByVal obj As String, ByVal ix As Integer, ByVal prg As Object, ByVal sField As String) As String
-        Throw New NotImplementedException("Program editor: menu trees, object panels and radio boxes")
+        Dim cmd As New Data.OleDb.OleDbCommand("SELECT * FROM pnl_obj WHERE pnl=? AND " & sField & "=?", cnMain)
+        cmd.Parameters.AddWithValue("@pnl", CInt(prg(0))) : cmd.Parameters.AddWithValue("@obj", obj)
+        Dim rd As Data.OleDb.OleDbDataReader = cmd.ExecuteReader
+        Prg_GetObjTxt2 = ""
+        If rd.Read Then Prg_GetObjTxt2 = Prg_GetObjTxt(ix, rd("tbl"), rd("nb"), rd("sb"), rd("offset"), prg)
+        rd.Close() : cmd.Dispose()
     End Function
 End Module

@@ -210,3 +210,14 @@ INSERT INTO txtsys VALUES
 COMMIT;
 INSERT INTO txtsys VALUES (9100,'Esci','Exit'),(9101,'Barre strumenti unite','Merged toolbars'),(9102,'Dimensione icone','Icon size');
 INSERT INTO txtsys VALUES (9010,'Versione dimostrativa: collegamento alla centrale non disponibile','Demo version: the link to the panel is not available');
+-- Centrale 41: nomi di zone e aree nel programma (editor del programma)
+INSERT INTO pnl_obj VALUES (4101,41,'ZO',8,0,8,32,0,8,0),(4102,41,'AR',4,0,8,160,0,16,0);
+INSERT INTO txtsys VALUES (9200,'Centrale','Control panel'),(9201,'Generale','General'),(9202,'Nome centrale','Panel name'),
+(9203,'Codice installatore','Installer code'),(9204,'Cifre codice','Code digits'),(9205,'Colore LED','LED colour'),
+(9206,'Opzioni','Options'),(9207,'Cicalino','Buzzer'),(9208,'Base tempi','Time base'),(9209,'Versione','Version'),
+(9210,'Modo test','Test mode'),(9211,'Zone','Zones'),(9212,'Zona','Zone'),(9213,'Nome','Name'),(9214,'Tipo','Type'),
+(9215,'Bilanciamento','Balance'),(9216,'24h','24h'),(9217,'Esclusa','Bypassed'),(9218,'Ingresso (s)','Entry (s)'),
+(9219,'Aree','Areas'),(9220,'Area','Area'),(9221,'Abilitata','Enabled'),(9222,'Logica','Logic'),(9223,'Tempi','Times'),
+(9224,'Unità','Unit'),(9225,'Sirena','Siren'),(9226,'Preallarme','Pre-alarm'),(9227,'Uscite','Outputs'),
+(9228,'Uscita','Output'),(9229,'Polarità','Polarity'),(9230,'Durata','Duration'),(9231,'Non usata','Unused'),
+(9232,'Istantanea','Instant'),(9233,'Ritardata','Delayed');

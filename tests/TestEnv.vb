@@ -12,6 +12,7 @@ Module TestEnv
     End Function
     Sub Fresh()
         mEnvironment.EraseConnection(mEnvironment.cnMain, False)
+        DrataRex.My.MyProject.Forms.fCfgLng = Nothing
         Dim sys As String = Path.Combine(Root, "system")
         For Each d In {sys, Path.Combine(Root, "archive")}
             If Directory.Exists(d) Then Directory.Delete(d, True)

@@ -4,9 +4,10 @@
 ' It keeps a program image (byte 0 panel type, byte 1 its firmware version), a state table, an event memory and a clock.
 ' Usage: mono panel.exe <file.prg> [com=7] [dir=.] [tcp=5007] [code=] [fw=23] [codes=<from>-<to>] [slow=200]
 '   the program received is saved as <dir>/panel.prg, the firmware as <dir>/panel-fw.bin, audio as <dir>/audio-<i>-<n>.wav
-'   codes: byte range that a program sent without codes (command 17) leaves as it was
+'   codes: byte range that a program sent without codes (command 17) leaves as it was (default 18-23, panel 41's installer code)
 '   slow: milliseconds the panel takes for each program, memory or firmware block
-' Console lines: "e <code> [detail]" records an event, "s <byte> <value>" sets a state byte, "q" quits.
+' Console lines: "e <code> [detail]" records an event, "s <byte> <value>" sets a state byte, "q" quits;
+' for tests, "d <n>" leaves the next n frames unanswered and "z <n>" receives the next n frames damaged.
 Option Strict Off
 Imports System.IO
 Imports System.Net
@@ -20,23 +21,27 @@ Module Panel
     Dim mem As New List(Of Byte()), live As New Queue(Of Byte())
     Dim audio As New Dictionary(Of String, Byte())
     Dim clockOfs As TimeSpan
-    Dim slow As Integer = 200, code As String = "", dir As String = ".", codesFrom As Integer = -1, codesTo As Integer = -1
+    Dim bad As Integer, slow As Integer = 200, code As String = "", dir As String = ".", codesFrom As Integer = 18, codesTo As Integer = 23
     ReadOnly lk As New Object
 
     ' Collegamento (seriale o TCP): ultima risposta per le ripetizioni, sessione, trasferimenti in corso
     Class Link
         Public rx As New List(Of Byte), lastSeq As Integer = -1, lastCmd As Integer, lastReply() As Byte
         Public ok As Boolean, prg, fwb, aud As List(Of Byte)
-        Public Out As Action(Of Byte())
+        Public Out As Action(Of Byte()), t As Date
         Sub Feed(b() As Byte, n As Integer)
+            If Now > t.AddMilliseconds(300) Then rx.Clear() ' resto di una trama guasta: il PC ripete dopo 1 s
+            t = Now
             For i As Integer = 0 To n - 1
                 rx.Add(b(i))
             Next
+            If bad < 0 And rx.Count > 5 Then rx(5) = rx(5) Xor 1 : bad += 1 ' prova: trama guasta
             Do
                 Dim err As Integer = 0
                 Dim f() As Byte = TakeFrame(rx, err)
                 If err <> 0 Then Out(MakeFrame(0, eFrm.NACK, {CByte(err)})) : Say("NACK " & err)
                 If f Is Nothing Then Exit Do
+                If bad > 0 Then bad -= 1 : Say("frame dropped") : Continue Do ' prova: nessuna risposta
                 If f(0) <> lastSeq Or f(1) <> lastCmd Or f(1) = eFrm.IDENT Then
                     Dim r As List(Of Byte)
                     Select Case f(1) ' tempo di scrittura/lettura della memoria della centrale
@@ -302,6 +307,8 @@ Module Panel
             SyncLock lk
                 Select Case w(0)
                     Case "q" : Exit Do
+                    Case "d" : bad = Val(w(1))
+                    Case "z" : bad = -Val(w(1))
                     Case "e" : If w.Length > 1 Then Ev(Val(w(1)), If(w.Length > 2, Val(w(2)), 0))
                     Case "s" : If w.Length > 2 Then stato(Val(w(1)) And 63) = Val(w(2)) : statoNew = True : Say("state " & w(1) & " = " & w(2))
                 End Select

@@ -1,0 +1,111 @@
+Imports System.IO
+
+Public Class ArchiveTests
+    Inherits UITest
+
+    <Fact>
+    Public Sub ListsGroupsPanelDateAndSize()
+        Dim f = Anag("a.prg", "a.mem"), p = f.lsw.Items("a.prg")
+        Assert.Equal({"gprg", "gmem"}, {p.Group.Name, f.lsw.Items("a.mem").Group.Name})
+        Assert.Equal({"a", "AX41 (41)", File.GetLastWriteTime(Pnl("a.prg")).ToString, "1 KB"}, p.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(x) x.Text))
+        Assert.Equal(GetTXT(3042, cnMain) & ": 2", f.sbCount.Text)
+    End Sub
+
+    ' la modifica del nome resta dopo l'avviso della copia (FileSystemWatcher)
+    <Fact>
+    Public Sub NewCopiesTheDefaultAndStartsRename()
+        Dim f = Anag()
+        f.btnNew.PerformClick()
+        Pump(700)
+        Assert.Equal(File.ReadAllBytes(Path.Combine(myCfg.DirSys, "41.prg")), File.ReadAllBytes(Pnl("AX41 Default it.prg")))
+        Assert.True(f.lsw.LabelEdit)
+        EndEdit(f, "nuovo")
+        Assert.True(File.Exists(Pnl("nuovo.prg")))
+    End Sub
+
+    <Fact>
+    Public Sub CopyTakesAFreeName()
+        Dim f = Anag("a.prg")
+        f.lsw.Items(0).Selected = True : f.btnCopy.PerformClick()
+        Assert.True(File.Exists(Pnl("a - Copia.prg")))
+    End Sub
+
+    <Fact>
+    Public Sub DeleteAsksAndCancelKeeps()
+        Dim f = Anag("a.prg")
+        f.lsw.Items(0).Selected = True
+        Reply(DialogResult.Cancel) : f.btnDel.PerformClick()
+        Said(725)
+        Assert.True(File.Exists(Pnl("a.prg")))
+        Reply(DialogResult.OK) : f.btnDel.PerformClick()
+        Assert.True(f.lsw.Items.Count = 0 And Not File.Exists(Pnl("a.prg")))
+    End Sub
+
+    <Fact>
+    Public Sub F2RenamesProgramAndMemory()
+        Dim f = Anag("a.prg", "a.mem")
+        f.lsw.Items("a.prg").Selected = True
+        Key(f.lsw, Keys.F2)
+        Assert.True(f.lsw.LabelEdit)
+        EndEdit(f, "b")
+        Assert.True(File.Exists(Pnl("b.prg")) And File.Exists(Pnl("b.mem")))
+    End Sub
+
+    <Fact>
+    Public Sub RenameRefusesAnExistingName()
+        Dim f = Anag("a.prg", "b.mem")
+        f.lsw.Items("a.prg").Selected = True
+        f.cmnuRename.PerformClick()
+        Reply(DialogResult.OK) : EndEdit(f, "b")
+        Said(3130)
+        Assert.True(File.Exists(Pnl("a.prg")))
+    End Sub
+
+    ' fPrg e fMem sono di altre issue: qui la centrale non gestita
+    <Fact>
+    Public Sub OpenRefusesAnotherPanel()
+        Dim f = Anag("a.prg")
+        File.WriteAllBytes(Pnl("a.prg"), New Byte() {99})
+        f.lsw.Items(0).Selected = True
+        Reply(DialogResult.OK) : f.btnEdit.PerformClick()
+        Said(816)
+        Assert.Same(f, Main.MdiChildren.Single)
+    End Sub
+
+    <Fact>
+    Public Sub FindThenFindNextWraps()
+        Dim f = Anag("a1.prg", "a2.prg", "b.prg")
+        f.lsw.Items(2).Focused = True
+        Reply(DialogResult.OK, "A") : f.btnFind.PerformClick()
+        Assert.Equal("a1.prg", f.lsw.SelectedItems(0).Name)
+        f.cmnuFindNext.PerformClick()
+        Assert.Equal("a2.prg", f.lsw.SelectedItems(0).Name)
+        Reply(DialogResult.OK, "zz") : Reply(DialogResult.OK, "zz") : f.btnFind.PerformClick()
+        Said(730)
+        Assert.True(f.lsw.Items(1).Selected)
+    End Sub
+
+    <Fact>
+    Public Sub FilterShowsShownOverTotal()
+        Dim f = Anag("a.prg", "b.prg", "c.mem")
+        f.txtF1.Text = "B"
+        f.cmnuFilter.PerformClick()
+        Assert.Equal(GetTXT(3042, cnMain) & ": 1/3", f.sbCount.Text)
+    End Sub
+
+    <Fact>
+    Public Sub F5Reloads()
+        Dim f = Anag()
+        File.WriteAllBytes(Pnl("a.prg"), New Byte() {41})
+        Key(f.lsw, Keys.F5)
+        Assert.Single(f.lsw.Items)
+    End Sub
+
+    <Fact>
+    Public Sub AFileCopiedByHandAppears()
+        Dim f = Anag()
+        File.Copy(Path.Combine(myCfg.DirSys, "41.prg"), Pnl("m.prg"))
+        Pump(1000)
+        Assert.Single(f.lsw.Items)
+    End Sub
+End Class
