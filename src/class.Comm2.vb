@@ -145,9 +145,9 @@ Public Class cComm2
         Model = r(1) : FwVersion = r(2) : prgLen = r(3) + r(4) * 256
         Log(41)
         Log(-100, "Centrale " & Model.ToString & ", fw " & FwText(FwVersion))
-        If sFile.Length = 0 AndAlso Prg.Count > 0 AndAlso Prg(0) <> Model Then
-            Log(42, Prg(0).ToString)
-            Log(-100, "Programma per la centrale " & Prg(0).ToString)
+        If sFile.Length = 0 AndAlso (Prg.Count = 0 OrElse Prg(0) <> Model) Then
+            Log(42, If(Prg.Count = 0, "", Prg(0).ToString))
+            Log(-100, "Programma per la centrale " & If(Prg.Count = 0, "?", Prg(0).ToString))
             Return False
         End If
         Return True
