@@ -3,5 +3,8 @@
 set -e
 cd "$(dirname "$0")"
 dotnet build DrataRex.Tests.vbproj -nologo -v q
+# stand-in della centrale e shim della porta seriale (stubs/)
+dotnet build ../stubs/panel/panel.vbproj -nologo -v q
+mkdir -p ../stubs/serial/bin && gcc -shared -fPIC -O2 -o ../stubs/serial/bin/libttyshim.so ../stubs/serial/ttyshim.c -ldl
 export MONO_IOMAP=all
-xvfb-run -a mono ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe ../app/t/prog/bin/DrataRex.Tests.dll -noshadow "$@"
+LD_PRELOAD=$PWD/../stubs/serial/bin/libttyshim.so xvfb-run -a mono ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe ../app/t/prog/bin/DrataRex.Tests.dll -noshadow "$@"
