@@ -221,3 +221,10 @@ INSERT INTO txtsys VALUES (9200,'Centrale','Control panel'),(9201,'Generale','Ge
 (9224,'Unità','Unit'),(9225,'Sirena','Siren'),(9226,'Preallarme','Pre-alarm'),(9227,'Uscite','Outputs'),
 (9228,'Uscita','Output'),(9229,'Polarità','Polarity'),(9230,'Durata','Duration'),(9231,'Non usata','Unused'),
 (9232,'Istantanea','Instant'),(9233,'Ritardata','Delayed');
+-- Eventi della centrale 41 (codice = eol.id; il dettaglio di 10/11 e' il numero della zona, famiglia ZO)
+INSERT INTO eol VALUES (1,5,1,'',1,'','Accensione centrale'),(2,5,1,'',1,'','Programmazione modificata'),
+(3,5,1,'',1,'','Orologio impostato'),(4,6,1,'',1,'','Codice operatore riconosciuto'),(5,5,1,'',1,'','Comando da PC'),
+(6,5,1,'',1,'','Firmware ricevuto'),(7,5,1,'',1,'','Parametri modificati'),(10,1,1,'ZO',1,'','Allarme zona'),
+(11,7,1,'ZO',1,'','Ripristino zona');
+INSERT INTO txtsys VALUES (9300,'Memoria eventi','Event memory'),(9301,'Data e ora','Date and time'),(9302,'Evento','Event'),
+(9303,'Aggiorna','Refresh');
