@@ -79,6 +79,8 @@ Partial Public Class fPrg
             LoadingData = True
             lsw.BeginUpdate()
             lsw.Items.Clear()
+            ' voci misurate in grassetto: Mono taglia quelle spuntate (in grassetto) al carattere della lista
+            lsw.Font = myCfgDrawing.FontBold
             For i As Integer = 1 To rd("maxi")
                 Dim s As String = Prg_GetObjTxt2(rd("obj"), i, myComm.Prg, "obj")
                 Dim it As ListViewItem = lsw.Items.Add(Format(i, "00") & If(s = "", "", " - " & s))

@@ -63,6 +63,10 @@ Public Class fPrgEdit
         Close()
     End Sub
 
+    ' la tastiera torna al programma (l'editor non ha proprietario; senza window manager nessuno la ridà)
+    Private Sub fPrgEdit_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        txtCaller.TopLevelControl.Activate()
+    End Sub
     Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
         Close()
     End Sub

@@ -64,7 +64,7 @@ Module mPrg
         Dim tbl As Integer = rd("tbl")
         If rd("type") = 1 Then
             If tbl = 14 Then Return GetColorAsHex2(Color.FromArgb(buf(p), buf(p + 1), buf(p + 2)))
-            If tbl = 1 Or tbl = 2 Or tbl = 3 Or tbl = 5 Then Return Prg_GetObjTxt(1, tbl, rd("nb"), p, 0, buf)
+            If Array.IndexOf({1, 2, 3, 5}, tbl) >= 0 Then Return Prg_GetObjTxt(1, tbl, rd("nb"), p, 0, buf)
         End If
         Return GetNum(ix, ixp, rd, buf).ToString
     End Function
