@@ -1,5 +1,3 @@
-Imports System.IO
-
 Module mCfg
     ' Configurazioni: tag 'chiave:valore' in system/cfg (01.txt generale, lang.txt lingua)
 

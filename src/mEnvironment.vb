@@ -1,5 +1,3 @@
-Imports System.IO
-
 Module mEnvironment
 
     Public Structure tCfg
@@ -63,11 +61,13 @@ Module mEnvironment
         cn = Nothing
     End Sub
     ''' <summary>
-    ''' First row's field as text; "" when there is no row or the value is Null.
+    ''' First row's field as text; "" when there is no row or the value is Null. args bind the
+    ''' '?' parameters in order.
     ''' </summary>
-    Function GetFieldValue(ByVal sSQL As String, ByVal sField As String, ByVal cn As Data.OleDb.OleDbConnection) As String
+    Function GetFieldValue(ByVal sSQL As String, ByVal sField As String, ByVal cn As Data.OleDb.OleDbConnection, ByVal ParamArray args() As Object) As String
         GetFieldValue = ""
         Dim cmd As New Data.OleDb.OleDbCommand(sSQL, cn)
+        For Each a In args : cmd.Parameters.AddWithValue("@p", a) : Next
         Dim rd As Data.OleDb.OleDbDataReader = cmd.ExecuteReader
         If rd.Read Then If Not IsDBNull(rd(sField)) Then GetFieldValue = rd(sField).ToString
         rd.Close() : cmd.Dispose()
@@ -77,31 +77,16 @@ Module mEnvironment
     ''' </summary>
     Function GetTXT(ByVal id As Long, ByVal cn As Data.OleDb.OleDbConnection) As String
         If IsNothing(cn) Then Return ""
-        Dim cmd As New Data.OleDb.OleDbCommand("SELECT txt FROM txt WHERE id=?", cn)
-        cmd.Parameters.AddWithValue("@id", id)
-        Dim rd As Data.OleDb.OleDbDataReader = cmd.ExecuteReader
-        GetTXT = ""
-        If rd.Read Then If Not IsDBNull(rd(0)) Then GetTXT = rd(0).ToString
-        rd.Close() : cmd.Dispose()
+        Return GetFieldValue("SELECT txt FROM txt WHERE id=?", "txt", cn, id)
     End Function
     ''' <summary>
     ''' Object code of an object id (obj.id), and the reverse.
     ''' </summary>
     Function GetObj(ByVal id As Long) As String
-        Dim cmd As New Data.OleDb.OleDbCommand("SELECT obj FROM obj WHERE id=?", cnMain)
-        cmd.Parameters.AddWithValue("@id", id)
-        Dim rd As Data.OleDb.OleDbDataReader = cmd.ExecuteReader
-        GetObj = ""
-        If rd.Read Then GetObj = rd(0).ToString
-        rd.Close() : cmd.Dispose()
+        Return GetFieldValue("SELECT obj FROM obj WHERE id=?", "obj", cnMain, id)
     End Function
     Function GetObjID(ByVal obj As String) As Long
-        Dim cmd As New Data.OleDb.OleDbCommand("SELECT id FROM obj WHERE obj=?", cnMain)
-        cmd.Parameters.AddWithValue("@obj", obj)
-        Dim rd As Data.OleDb.OleDbDataReader = cmd.ExecuteReader
-        GetObjID = 0
-        If rd.Read Then GetObjID = rd(0)
-        rd.Close() : cmd.Dispose()
+        Return Val(GetFieldValue("SELECT id FROM obj WHERE obj=?", "id", cnMain, obj))
     End Function
 #End Region
 

@@ -1,5 +1,3 @@
-Imports System.IO
-
 Module mOledb
 
     ''' <summary>
@@ -64,11 +62,8 @@ Module mOledb
         Using fs As New FileStream(sPath, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
             If fs.Read(b, 0, 1) = 0 Then Return ""
         End Using
-        Dim cmd As New Data.OleDb.OleDbCommand("SELECT txt FROM pnl WHERE id=?", cn)
-        cmd.Parameters.AddWithValue("@id", CInt(b(0)))
-        Dim rd As Data.OleDb.OleDbDataReader = cmd.ExecuteReader
-        GetPnlNameAndPnlCodeFromPrg = ""
-        If rd.Read Then GetPnlNameAndPnlCodeFromPrg = rd("txt") & " (" & b(0).ToString & ")"
-        rd.Close() : cmd.Dispose()
+        Dim txt As String = GetFieldValue("SELECT txt FROM pnl WHERE id=?", "txt", cn, CInt(b(0)))
+        If txt = "" Then Return ""
+        Return txt & " (" & b(0).ToString & ")"
     End Function
 End Module
