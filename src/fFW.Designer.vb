@@ -273,7 +273,7 @@ Partial Class fFW
         Me.Label7.Size = New System.Drawing.Size(102, 14)
         Me.Label7.TabIndex = 101
         Me.Label7.Tag = ""
-        Me.Label7.Text = "105 Porta COM"
+        Me.Label7.Text = "0105 Porta COM"
         '
         'Panel1
         '

@@ -8,7 +8,8 @@ Public Class fFW
     Dim myLogs As cLogs
   
     Private Sub WriteLog(sLog As String)
-
+        ' chiamata dal thread di BGW: i controlli si toccano solo dal thread della finestra
+        If InvokeRequired Then Invoke(New Action(Of String)(AddressOf WriteLog), sLog) : Return
         Dim sTemp As String = sLog
         If txtMon.Lines.Count > 0 Then
             sTemp = vbCrLf & sTemp
@@ -54,6 +55,7 @@ Public Class fFW
         Return sReturn
     End Function
     Private Sub CmdHandler()
+        If InvokeRequired Then Invoke(New Action(AddressOf CmdHandler)) : Return
         Dim bSts As Boolean
         bSts = myComm.IsRunning
         btnStart.Enabled = Not (bSts)
@@ -66,10 +68,6 @@ Public Class fFW
 
     Private Sub fFW_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim p As Point
-
-        ' BGW_DoWork writes to txtMon and the buttons from the worker thread; without this, debug
-        ' runs throw on those cross-thread calls.
-        Control.CheckForIllegalCrossThreadCalls = False
 
         GetAllTXT(Me, Nothing, cnMain)
 
