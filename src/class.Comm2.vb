@@ -1,11 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports System.IO
-Imports System.IO.Ports
-Imports System.Net.Sockets
-Imports System.Collections.Concurrent
-Imports System.Threading
-Imports System.Runtime.CompilerServices
 
 ' Collegamento con la centrale. Un thread possiede la porta (COM<n>, o host:port su TCP con SSL se chiesto) e fa da
 ' master: manda una trama (mConst.MakeFrame) e aspetta la risposta, che vale da conferma; su timeout, trama guasta o
@@ -30,7 +24,7 @@ Public Class cComm2
     End Structure
     Const PRGBLK As Integer = 256, FWBLK As Integer = 512, AUDBLK As Integer = 512, MEMBLK As Integer = 50
     Dim qCmd As New ConcurrentQueue(Of tCmd)
-    Dim th As Thread
+    Dim th As Threading.Thread
     Dim sp As SerialPort, tcp As TcpClient, st As Stream
     Dim sEP As String = "", sHost, sCode, sFile As String
     Dim iPort, iPanel, prgLen As Integer, bSsl As Boolean
@@ -87,7 +81,7 @@ Public Class cComm2
         Dim c As tCmd
         Do While qCmd.TryDequeue(c) : Loop
         bRunning = True ' subito, perche' i chiamanti lo leggono appena tornati
-        th = New Thread(AddressOf Work) With {.IsBackground = True}
+        th = New Threading.Thread(AddressOf Work) With {.IsBackground = True}
         th.Start()
     End Sub
     ' Ferma il collegamento (e il trasferimento in corso)
@@ -171,7 +165,7 @@ Public Class cComm2
             ElseIf t >= 250 Then ' ogni 250 ms chiede alla centrale stato ed eventi
                 Poll() : t = 0
             Else
-                Thread.Sleep(20) : t += 20
+                Threading.Thread.Sleep(20) : t += 20
             End If
         Loop
     End Sub

@@ -1,7 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports System.Data.OleDb
-Imports System.Collections.Concurrent
 ' Eventi della centrale tradotti con le tabelle eol (id = codice dell'evento) ed eol_cat del database principale.
 ' Un evento e' di mConst.EVLEN byte: codice (2), dettaglio (2, il numero dell'oggetto), giorno, mese, anno-2000, ore, minuti, secondi.
 Public Class cEvents
