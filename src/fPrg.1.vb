@@ -95,10 +95,29 @@ Partial Public Class fPrg
         rd.Close()
         cm.Dispose()
     End Sub
+    ''' <summary>
+    ''' Gli elementi 1..maxi della famiglia nel suo gruppo di lsw (Tag "maxi|singolare"): Name famiglia
+    ''' e indice (es. "ZO3"), testo "Zona 3 - Porta" col nome dal programma (pnl_obj), stato non
+    ''' connesso (immagine 0). Con 'solo programmati' (cdir_all 0) salta quelli che la formula tblcalc2
+    ''' della riga '[cdir famiglia txt]' da' non programmati. Restituisce quanti ne aggiunge.
+    ''' </summary>
     Private Function LoadObjects(ByVal family As String, ByVal lsw As ListView) As Integer
-        Throw New NotImplementedException("Program editor: menu trees, object panels and radio boxes")
+        Dim g As ListViewGroup = lsw.Groups(family), t() As String = CStr(g.Tag).Split("|"c)
+        Dim calc As Object = GetFieldValue("SELECT tblcalc2 FROM struct WHERE txt=?", "tblcalc2", myCN, "[cdir " & family & " txt]")
+        lsw.BeginUpdate()
+        For i As Integer = 1 To Val(t(0))
+            If myCfgPrg.cdir_all = 0 And Val(calc) > 0 AndAlso CheckCalcValue(i, calc, myCN, myComm.Prg) Then Continue For
+            Dim s As String = Prg_GetObjTxt2(family, i, myComm.Prg, "obj")
+            Dim it As ListViewItem = lsw.Items.Add(family & i, t(1) & " " & i & If(s = "", "", " - " & s), 0)
+            it.Group = g
+            it.SubItems.Add(sNotConnected)
+            LoadObjects += 1
+        Next
+        lsw.EndUpdate()
     End Function
     Private Sub DeleteObjects(ByVal family As String, ByVal lsw As ListView)
-        Throw New NotImplementedException("Program editor: menu trees, object panels and radio boxes")
+        For i As Integer = lsw.Items.Count - 1 To 0 Step -1
+            If lsw.Items(i).Group Is lsw.Groups(family) Then lsw.Items.RemoveAt(i)
+        Next
     End Sub
 End Class

@@ -506,7 +506,8 @@ Partial Public Class fPrg
                     cmnu = cmnuLsw4
             End Select
             lsw.Items.Clear()
-            btn.DropDownItems.Clear()
+            ' Elimina tutto e il separatore del designer restano: si tolgono solo le famiglie
+            Do While btn.DropDownItems.Count > 2 : btn.DropDownItems.RemoveAt(2) : Loop
             cmnu.Items.Clear()
 
             'delete buttons

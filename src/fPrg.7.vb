@@ -441,7 +441,7 @@ Partial Public Class fPrg
         If sNodeTagToCopy = trw2.SelectedNode.Tag Then Exit Sub
 
         If trw2.Tag <> "" Then
-            TRW_CopyNode(sNodeTagToCopy, trw2.SelectedNode, myComm.Prg, myCN, cnMenu)
+            TRW_CopyNode(sNodeTagToCopy, trw2.SelectedNode, myComm.Prg, myCN, cnMenu) : SomethingToSave = True
 
         Else
             ' The "ix:" values in tags count from 1, while the byte arithmetic below counts from
@@ -538,7 +538,7 @@ Partial Public Class fPrg
 
         If IsNothing(trw2.SelectedNode) Then Exit Sub
 
-        Dim n As TreeNode = TRW_AddNode(trw2.SelectedNode, myComm.Prg, myCN, cnMenu)
+        Dim n As TreeNode = TRW_AddNode(trw2.SelectedNode, myComm.Prg, myCN, cnMenu) : SomethingToSave = True
         ' The parent is expanded first so the new node is visible. Selecting it then raises
         ' AfterSelect, which loads its grid.
         trw2.SelectedNode.Expand()
@@ -550,7 +550,7 @@ Partial Public Class fPrg
 
         If IsNothing(trw2.SelectedNode) Then Exit Sub
 
-        TRW_DelNode(trw2.SelectedNode, myComm.Prg.ToArray, cnMenu)
+        TRW_DelNode(trw2.SelectedNode, myComm.Prg, cnMenu) : SomethingToSave = True
 
     End Sub
 

@@ -64,4 +64,27 @@ INSERT INTO tbl VALUES (1,20,0,9231,'Non usata',0,'',0,0,0,0,0,0),(2,20,1,9232,'
 -- formula idp: somma dei campi per mul; tblcalc2 di struct: vero (grigio) quando la somma e' 0
 CREATE TABLE tblcalc (id INTEGER, idp INTEGER, sb INTEGER, nb INTEGER, mb INTEGER, offset INTEGER, offset2 SMALLINT, mul INTEGER);
 INSERT INTO tblcalc VALUES (1,10,96,1,255,1,0,1),(2,11,168,1,1,16,0,1),(3,12,120,1,255,1,0,60),(4,12,128,1,255,1,0,1);
+-- Albero menu (mMenu): idh "menu:60" fa del nodo 6 un albero menu. La riga 60 descrive le voci: maxi voci,
+-- byte del padre a sb + (ix-1)*offset (0: voce libera), record di offset byte; le voci 1-4 sono le radici fisse
+-- (senza griglia). Le righe figlie di 60 sono la griglia di ogni voce (offsetrip); refresh:tw2 e' il nome del nodo.
+-- '[cdir XX txt]' (del=1, fuori dagli alberi): famiglia XX delle liste oggetti e dei box radio, maxi elementi,
+-- nomi a sb + (ix-1)*offset (nb byte), tblcalc2: elemento non programmato quando la formula da' 0.
+INSERT INTO struct VALUES
+(6,1,5,9234,'Menu tastiera','menu:60','menu.png',0,0,0,0,0,0,0,0,0,0,0,0,0,NULL,NULL,0,0,NULL,NULL),
+(60,6,1,9235,'Voce',NULL,NULL,1,0,0,16,0,0,0,640,1,255,16,0,0,NULL,NULL,0,0,NULL,NULL),
+(61,60,1,9213,'Nome','refresh:tw2',NULL,3,0,0,0,1,0,2,641,12,255,0,0,16,NULL,NULL,0,0,NULL,NULL),
+(62,60,2,9236,'Azione',NULL,NULL,3,0,0,0,3,0,24,653,1,255,0,0,16,NULL,NULL,0,0,NULL,NULL),
+(63,60,3,9237,'Numero',NULL,NULL,3,0,0,0,1,0,0,654,1,255,0,0,16,NULL,NULL,0,0,NULL,NULL),
+(64,60,4,9238,'Con codice',NULL,NULL,3,0,0,0,2,0,0,655,1,1,0,0,16,NULL,NULL,0,0,NULL,NULL),
+(70,-1,1,NULL,'[cdir CE txt]','[cdir CE txt]',NULL,-1,1,0,1,0,0,0,2,16,255,0,0,0,NULL,NULL,0,0,NULL,NULL),
+(71,-1,2,NULL,'[cdir ZO txt]','[cdir ZO txt]',NULL,-1,1,0,8,0,0,0,32,8,255,8,0,0,NULL,10,0,0,NULL,NULL),
+(72,-1,3,NULL,'[cdir US txt]','[cdir US txt]',NULL,-1,1,0,2,0,0,0,0,0,0,0,0,0,NULL,NULL,0,0,NULL,NULL),
+(73,-1,4,NULL,'[cdir UT txt]','[cdir UT txt]',NULL,-1,1,0,4,0,0,0,224,8,255,8,0,0,NULL,NULL,0,0,NULL,NULL),
+(74,-1,5,NULL,'[cdir AR txt]','[cdir AR txt]',NULL,-1,1,0,4,0,0,0,160,8,255,16,0,0,NULL,11,0,0,NULL,NULL),
+(75,-1,6,NULL,'[cdir FAL txt]','[cdir FAL txt]',NULL,-1,1,0,4,0,0,0,256,8,255,8,0,0,NULL,13,0,0,NULL,NULL),
+(76,-1,7,NULL,'[cdir FAC txt]','[cdir FAC txt]',NULL,-1,1,0,2,0,0,0,296,8,255,8,0,0,NULL,14,0,0,NULL,NULL);
+INSERT INTO tbl VALUES (6,24,0,9242,'Sottomenu',0,'',0,0,0,0,0,0),(7,24,1,9243,'Inserisci area',0,'',0,0,0,0,0,0),
+(8,24,2,9244,'Disinserisci area',0,'',0,0,0,0,0,0),(9,24,3,9245,'Attiva uscita',0,'',0,0,0,0,0,0);
+-- dispositivi radio programmati: tipo diverso da 0
+INSERT INTO tblcalc VALUES (5,13,288,1,255,1,0,1),(6,14,312,1,255,1,0,1);
 COMMIT;

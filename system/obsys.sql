@@ -228,3 +228,19 @@ INSERT INTO eol VALUES (1,5,1,'',1,'','Accensione centrale'),(2,5,1,'',1,'','Pro
 (11,7,1,'ZO',1,'','Ripristino zona');
 INSERT INTO txtsys VALUES (9300,'Memoria eventi','Event memory'),(9301,'Data e ora','Date and time'),(9302,'Evento','Event'),
 (9303,'Aggiorna','Refresh');
+-- Centrale 41: famiglie delle liste oggetti (pnl_obj ob=1) e dei box radio; i pulsanti dei box (65xx, 66xx) hanno ob=0
+UPDATE pnl_obj SET ob=1 WHERE id IN (4101,4102);
+INSERT INTO obj VALUES (16,'CE',1,'Centrale',9200,0),(1,'ZO',2,'Zone',9212,0),(2,'US',3,'Uscite',9228,0),(15,'UT',4,'Utenti',9239,0),
+(3,'AR',5,'Aree',9220,0),(65,'FAL',6,'Rilevatori radio',9240,0),(66,'FAC',7,'Attuatori radio',9241,0),
+(6501,'Al_',0,'',0,1),(6502,'AlStr_',0,'',0,0),(6503,'AlBat_',0,'',0,2),(6504,'AlSig_',0,'',0,3),(6505,'AlTmp_',0,'',0,4),(6506,'AlCmd_',0,'',0,5),
+(6601,'Ac_',0,'',0,1),(6602,'ACStr_',0,'',0,0),(6603,'AcBat_',0,'',0,2),(6604,'AcSig_',0,'',0,3),(6605,'AcTmp_',0,'',0,4),(6606,'AcCmd_',0,'',0,5),(6607,'AcOut_',0,'',0,6);
+INSERT INTO img VALUES (1,'rb_stat.png','AX'),(2,'rb_bat.png','AX'),(3,'rb_sig.png','AX'),(4,'rb_tmp.png','AX'),(5,'rb_cmd.png','AX'),(6,'rb_out.png','AX');
+INSERT INTO pnl_obj VALUES (4103,41,'CE',1,0,16,2,0,0,1),(4104,41,'US',2,0,0,0,0,0,1),(4105,41,'UT',4,0,8,224,0,8,1),
+(4106,41,'FAL',4,0,8,256,0,8,1),(4107,41,'FAC',2,0,8,296,0,8,1),(4108,41,'Al_',4,0,0,0,0,0,0),(4109,41,'AlCmd_',4,0,0,0,0,0,0),
+(4110,41,'Ac_',2,0,0,0,0,0,0),(4111,41,'AcCmd_',2,0,0,0,0,0,0),(4112,41,'AcOut_',2,0,0,0,0,0,0);
+INSERT INTO obj_cmd VALUES (1,'ZO',1,20,'Escludi'),(2,'ZO',2,21,'Includi'),(3,'AR',1,22,'Inserisci'),(4,'AR',2,23,'Disinserisci'),
+(5,'US',1,24,'Attiva'),(6,'US',2,25,'Disattiva');
+INSERT INTO pnl_cmd VALUES (1,41,'ZO',1,1),(2,41,'ZO',2,1),(3,41,'AR',3,1),(4,41,'AR',4,1),(5,41,'US',5,1),(6,41,'US',6,1);
+INSERT INTO txtsys VALUES (9234,'Menu tastiera','Keypad menu'),(9235,'Voce','Item'),(9236,'Azione','Action'),(9237,'Numero','Number'),
+(9238,'Con codice','Code required'),(9239,'Utente','User'),(9240,'Rilevatore radio','Radio detector'),(9241,'Attuatore radio','Radio actuator'),
+(9242,'Sottomenu','Submenu'),(9243,'Inserisci area','Arm area'),(9244,'Disinserisci area','Disarm area'),(9245,'Attiva uscita','Output on');

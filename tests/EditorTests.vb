@@ -1,0 +1,229 @@
+Imports System.IO
+Imports System.Reflection
+
+' Editor del programma (fPrg) sulla centrale 41: alberi, griglia, modifica dei valori, salvataggio
+Public Class EditorTests
+    Inherits UITest
+    Implements IDisposable
+    Private f As fPrg
+    ' le modifiche lasciate da un test si perdono: la chiusura di fMain non chiede nulla
+    Private Sub Drop() Implements IDisposable.Dispose
+        If f IsNot Nothing Then f.GetType.GetField("SomethingToSave", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, False)
+        MyBase.Dispose()
+    End Sub
+    ' nuovo programma nell'archivio (casa.prg, copia di 41.prg, impianto "Rossi"), aperto dall'archivio
+    Private Sub Open()
+        Boot()
+        Call New Data.OleDb.OleDbCommand("UPDATE impianti SET name='Rossi' WHERE id=0", cnMain).ExecuteNonQuery()
+        Main.mnuAnag.PerformClick()
+        Dim a As fAnag = Main.ActiveMdiChild
+        a.btnNew.PerformClick() : Pump(700) : EndEdit(a, "casa")
+        a.btnEdit.PerformClick()
+        f = Main.ActiveMdiChild
+    End Sub
+    Private Function M(n As String) As Object
+        Dim t = f.GetType, b = BindingFlags.NonPublic Or BindingFlags.Instance
+        Return If(t.GetProperty(n, b)?.GetValue(f), t.GetField(n, b).GetValue(f))
+    End Function
+    Private Function Grd() As DataGridView
+        Return M("grd")
+    End Function
+    Private Function Trw2() As TreeView
+        Return M("trw2")
+    End Function
+    Private Function Prg() As List(Of Byte)
+        Return M("myComm").Prg
+    End Function
+    Private Function Col(c As Integer) As String()
+        Return Grd.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(c).Value & "")).ToArray
+    End Function
+    Private Sub Sel(trw As String, ParamArray path() As Integer)
+        Dim n As TreeNodeCollection = M(trw).Nodes, nd As TreeNode = Nothing
+        For Each i In path : nd = n(i) : n = nd.Nodes : Next
+        M(trw).SelectedNode = nd : Pump(50)
+    End Sub
+    ' tasti e doppio clic come li passa il ciclo dei messaggi (PreProcessMessage, poi WndProc)
+    Private Sub Send(ParamArray w() As Message)
+        For Each m1 In w
+            If m1.WParam <> 0 AndAlso Not Grd.PreProcessMessage(m1) Then GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Grd, {m1})
+        Next
+        Pump(150)
+    End Sub
+    Private Sub Press(k As Keys, Optional ch As Integer = 0)
+        Send(Message.Create(Grd.Handle, &H100, k, 0), Message.Create(Grd.Handle, &H102, ch, 0))
+    End Sub
+    Private Sub DblClick(c As Integer, r As Integer)
+        Dim rc = Grd.GetCellDisplayRectangle(c, r, False), p = (rc.Y + 4) << 16 Or (rc.X + 4)
+        Send({&H201, &H202, &H203, &H202}.Select(Function(w) Message.Create(Grd.Handle, w, 1, p)).ToArray)
+    End Sub
+    Private Function Editor() As fPrgEdit
+        Return Application.OpenForms.OfType(Of fPrgEdit).Single
+    End Function
+    Private Sub OpenFile(fn As String)
+        f = mMain.OpenPrg(fn, Main)
+    End Sub
+    Private Sub Ok(e As fPrgEdit)
+        e.btnOK.PerformClick() : Pump(150)
+    End Sub
+    Private Function Txt(p As Integer, n As Integer) As String
+        Return Text.Encoding.ASCII.GetString(Prg.ToArray, p, n)
+    End Function
+
+    <Fact>
+    Public Sub OpenFromTheArchiveShowsTheTreesAndTheValuesOfTheBytes()
+        Open()
+        Assert.Equal("Rossi - Programmazione (AX41, casa.prg)", f.Text)
+        Assert.Equal("Centrale » Generale", f.lblPath.Text)
+        Assert.Equal({"AX41", "******", "8", "#00C000", "", "¤", "s", "1"}, Col(1))
+    End Sub
+
+    <Fact>
+    Public Sub MovingThroughBothTreesMovesThePathAndTheGrid()
+        Open()
+        Sel("trw1", 0, 1)
+        Assert.Equal("Centrale » Zone", f.lblPath.Text)
+        Assert.Equal({"Zona 1 - Porta", "Porta", "Ritardata", "NO", "-", "-", "90"}, Enumerable.Range(0, 7).Select(Function(c) Col(c)(0)))
+        Assert.Equal(SystemColors.GrayText, Grd.Rows(2).DefaultCellStyle.ForeColor)
+        Sel("trw1", 0, 2)
+        Assert.Equal({"Area 1 - Casa", "Area 2 - Garage", "Area 3", "Area 4"}, Trw2.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+        Assert.Equal(SystemColors.GrayText, Trw2.Nodes(2).ForeColor)
+        Assert.Equal({"Casa", "¤", "OR"}, Col(1))
+        Sel("trw2", 1, 0)
+        Assert.Equal("Centrale » Aree » Area 2 - Garage » Tempi", f.lblPath.Text)
+        Assert.Equal({"min", "3 min"}, Col(1))
+        Sel("trw1", 0, 3)
+        Assert.Equal({"5 s", "2 min"}, Col(3))
+    End Sub
+
+    <Fact>
+    Public Sub EditorOpensByF2EnterDoubleClickAndMenuAndWritesTheBytes()
+        Open()
+        Grd.CurrentCell = Grd.Rows(0).Cells(1) : Press(Keys.F2)
+        Dim e = Editor()
+        Assert.Equal("Centrale » Generale » Nome centrale", e.Text)
+        e.txt.Text = "Magazzino" : Ok(e)
+        Assert.Equal("Magazzino       ", Txt(2, 16))
+        Grd.CurrentCell = Grd.Rows(1).Cells(1) : Press(Keys.Enter, 13)
+        e = Editor() : e.txt.Text = "1234" : Ok(e)
+        Assert.Equal("****", Grd.Rows(1).Cells(1).Value)
+        Assert.Equal("1234  ", Txt(18, 6))
+        DblClick(1, 2)
+        Assert.Equal("4", Grd.Rows(2).Cells(1).Value)
+        Assert.Equal(0, Prg(24))
+        TestEnv.AnswerDialog(Of Form)(Sub(d)
+                                          f.CD.Color = Color.Red : d.DialogResult = DialogResult.OK
+                                      End Sub, Function(d) d.Modal)
+        Grd.CurrentCell = Grd.Rows(3).Cells(1) : f.cmnuGrdEdit.PerformClick() : Pump(150)
+        Assert.Equal("#FF0000", Grd.Rows(3).Cells(1).Value)
+        Assert.Equal({255, 0, 0}, Prg.Skip(25).Take(3).Select(Function(b) CInt(b)))
+        ' valore calcolato: 125 s in minuti e secondi
+        Sel("trw1", 0, 1)
+        Grd.CurrentCell = Grd.Rows(1).Cells(6) : Press(Keys.F2)
+        e = Editor() : e.num.Value = 125 : Ok(e)
+        Assert.Equal({2, 5}, {Prg(121), Prg(129)})
+    End Sub
+
+    <Fact>
+    Public Sub EditOfSeveralCellsRulesAndRefreshTargets()
+        Open()
+        Sel("trw1", 0, 1)
+        ' 24h di tre zone dopo la domanda 728
+        Grd.CurrentCell = Grd.Rows(0).Cells(4)
+        Grd.Rows(2).Cells(4).Selected = True
+        Reply(DialogResult.OK) : Press(Keys.F2)
+        Assert.Contains("celle selezionate", TestEnv.MessageText(Shown))
+        Assert.Equal({2, 2, 2}, Prg.Skip(104).Take(3).Select(Function(b) b And 2))
+        ' Tipo "Non usata": la regola spegne 24h, la riga diventa grigia (refresh:grd)
+        Grd.CurrentCell = Grd.Rows(1).Cells(2) : Press(Keys.F2)
+        Dim e = Editor()
+        e.cmb.SelectedIndex = 0 : Ok(e)
+        Assert.Equal({"Non usata", "-"}, {Grd.Rows(1).Cells(2).Value, Grd.Rows(1).Cells(4).Value})
+        Assert.Equal({0, 0}, {Prg(97), Prg(105)})
+        Assert.Equal(SystemColors.GrayText, Grd.Rows(1).DefaultCellStyle.ForeColor)
+        ' nome e abilitazione dell'area rifanno il nodo (refresh:tw2); l'unita' rifa' i type 5
+        Sel("trw1", 0, 2) : Sel("trw2", 2)
+        Grd.CurrentCell = Grd.Rows(0).Cells(1) : Press(Keys.F2)
+        e = Editor() : e.txt.Text = "Ufficio" : Ok(e)
+        DblClick(1, 1)
+        Assert.Equal("Area 3 - Ufficio", Trw2.Nodes(2).Text)
+        Assert.Equal(SystemColors.ControlText, Trw2.Nodes(2).ForeColor)
+        Sel("trw1", 0, 3)
+        Grd.CurrentCell = Grd.Rows(0).Cells(2) : Press(Keys.F2)
+        e = Editor() : e.cmb.SelectedIndex = 1 : Ok(e)
+        Assert.Equal("5 min", Grd.Rows(0).Cells(3).Value)
+    End Sub
+
+    <Fact>
+    Public Sub CheckListItemsAndAllOfThemSetTheBits()
+        Open()
+        Sel("trw1", 0, 1)
+        Grd.CurrentCell = Grd.Rows(1).Cells(2)
+        Assert.False(f.sp2.Panel2Collapsed)
+        Assert.Equal({"01 - Casa", "02 - Garage", "03", "04"}, f.lsw.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+        f.lsw.Items(2).Checked = True
+        f.lsw.Items(0).Checked = False
+        Assert.Equal(6, Prg(113))
+        f.chk.PerformClick()
+        Assert.Equal(15, Prg(113))
+        f.unchk.PerformClick()
+        Assert.Equal(0, Prg(113))
+    End Sub
+
+    <Fact>
+    Public Sub SaveFromToolbarAndMenuAndTheQuestionOnClosing()
+        Open()
+        Dim fn = Pnl("casa.prg")
+        DblClick(1, 5) : f.btnSave.PerformClick()
+        Assert.Equal(0, File.ReadAllBytes(fn)(28))
+        DblClick(1, 5) : f.mnuSave.PerformClick()
+        Assert.Equal(1, File.ReadAllBytes(fn)(28))
+        DblClick(1, 5)
+        Reply(DialogResult.Cancel) : f.Close()
+        Assert.Equal("Salvare le modifiche?", TestEnv.MessageText(Shown))
+        Assert.False(f.IsDisposed)
+        Reply(DialogResult.No) : f.Close()
+        Assert.True(f.IsDisposed)
+        Assert.Equal(1, File.ReadAllBytes(fn)(28))
+        OpenFile(fn) : DblClick(1, 5)
+        Reply(DialogResult.Yes) : f.Close()
+        Assert.Equal(0, File.ReadAllBytes(fn)(28))
+    End Sub
+
+    <Fact>
+    Public Sub CopyAndPasteARepeatedNodeThenResetItFromTheDefault()
+        Open()
+        Sel("trw1", 0, 2) : Sel("trw2", 1)
+        f.cmnuTrw2Copy.PerformClick()
+        Sel("trw2", 3) : f.cmnuTrw2Paste.PerformClick()
+        Assert.Equal(Prg.Skip(176).Take(16), Prg.Skip(208).Take(16))
+        Assert.Equal({0, 8}, Prg.Skip(112).Take(2).Select(Function(b) b And 8))
+        Assert.Equal("Area 4 - Garage", Trw2.Nodes(3).Text)
+        f.cmnuTrw2Reset.PerformClick()
+        Assert.Equal(File.ReadAllBytes(Path.Combine(myCfg.DirSys, "41.prg")), Prg.ToArray)
+        Assert.Equal(SystemColors.GrayText, Trw2.Nodes(3).ForeColor)
+    End Sub
+
+    <Fact>
+    Public Sub AnOlderShorterProgramOpensCompletedFromTheDefault()
+        Boot()
+        Dim b = File.ReadAllBytes(Path.Combine(myCfg.DirSys, "41.prg")), fn = Pnl("old.prg")
+        b(2) = 66 : File.WriteAllBytes(fn, b.Take(256).ToArray)
+        OpenFile(fn)
+        Assert.Equal("BX41", Col(1)(0))
+        Sel("trw1", 0, 3)
+        Assert.Equal({"5 s", "2 min"}, Col(3))
+        Assert.Equal(1024, File.ReadAllBytes(fn).Length)
+    End Sub
+
+    <Fact>
+    Public Sub AdvancedRowsShowOnlyFromTheirLevelInTheirColour()
+        Boot()
+        File.Copy(Path.Combine(myCfg.DirSys, "41.prg"), Pnl("a.prg"))
+        myCfgPrg.prg_adv = 1 : Set_CfgPrg(myCfg.DirSys, myCfgPrg)
+        OpenFile(Pnl("a.prg"))
+        Assert.Equal("Modo test", Grd.Rows(8).Cells(0).Value)
+        Assert.Equal(AdvColor, Grd.Rows(8).Cells(0).Style.ForeColor)
+        Sel("trw1", 0, 2) : Sel("trw2", 0, 0)
+        Assert.Equal({"s", "180 s", "10 s"}, Col(1))
+    End Sub
+End Class
