@@ -15,7 +15,12 @@ Public Class fMain
     Private Sub fMain_MdiChildActivate(sender As Object, e As EventArgs) Handles Me.MdiChildActivate
         Dim f As Form = ActiveMdiChild
         If f IsNot Nothing Then RemoveHandler f.FormClosing, AddressOf MdiChild_FormClosing : AddHandler f.FormClosing, AddressOf MdiChild_FormClosing
+        ' Mono non solleva MdiChildActivate quando un figlio si attiva con il mouse
+        If f IsNot Nothing Then RemoveHandler f.Activated, AddressOf MdiChild_Activated : AddHandler f.Activated, AddressOf MdiChild_Activated
         Set_MainMenu_MDI(myCfgGeneral.mdi) : Set_MainToolbar_MDI(myCfgGeneral.mdi)
+    End Sub
+    Private Sub MdiChild_Activated(sender As Object, e As EventArgs)
+        Set_MainToolbar_MDI(myCfgGeneral.mdi)
     End Sub
     ' le voci tornano al figlio prima che si chiuda (Mono non rinnova MdiChildActivate per l'ultimo);
     ' il suo FormClosing, gia' eseguito, puo' aver annullato la chiusura
