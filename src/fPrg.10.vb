@@ -80,6 +80,7 @@ Partial Public Class fPrg
     End Sub
 
     Private Sub RTB_WriteLog(ByVal sLog As String, Optional ByVal bc As Color = Nothing, Optional ByVal fc As Color = Nothing)
+        If InvokeRequired Then Invoke(New Action(Of String, Color, Color)(AddressOf RTB_WriteLog), sLog, bc, fc) : Return
         Dim s As String = sLog & " "
         ' A newline is added only when the log already has text, so the first line is not blank.
         If RTB.Lines.Count > 0 Then s = vbNewLine & s
@@ -91,7 +92,8 @@ Partial Public Class fPrg
             RTB.SelectionStart = RTB.TextLength - sLog.Length - 1
             RTB.SelectionLength = sLog.Length
             RTB.SelectionBackColor = bc
-            RTB.SelectionColor = fc
+            ' Mono non dipinge lo sfondo della selezione: li' il testo prende il colore di sfondo, se non e' chiaro
+            RTB.SelectionColor = If(Type.GetType("Mono.Runtime") IsNot Nothing AndAlso bc.GetBrightness < 0.9, bc, fc)
         End If
         RTB.ResumeLayout()
     End Sub

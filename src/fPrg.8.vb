@@ -12,16 +12,24 @@ Partial Public Class fPrg
         Dim pnl As Long
         pnl = GetParameter(trw.SelectedNode.Tag, "id:")
         Dim ix As Long
-        ix = GetParameter(trw.SelectedNode.Tag, "ix:")
+        ' indice del nodo da 0 (i nodi di trw1 non hanno ix:)
+        ix = Math.Max(Val(GetParameter(trw.SelectedNode.Tag, "ix:")) - 1, 0)
         Dim cmdx As New OleDbCommand("SELECT * FROM structd WHERE rip<>0 And idp=" & pnl.ToString & " ORDER BY id", myCN)
         Dim rX As OleDbDataReader = cmdx.ExecuteReader
         Dim n2 As Integer
-        If rX.HasRows Then
-            n2 = 0
-        End If
+        Dim cOMMAND As List(Of Byte)
+        ' un blocco per riga (e per ognuna delle nrip ripetizioni ogni offsetrip byte), posizione come in cmnuTrw2Reset
+        Do While rX.Read
+            For n2 = 0 To Math.Max(rX("nrip"), 1) - 1
+                Dim p As Integer = rX("sb") + ix * rX("offset") + n2 * rX("offsetrip")
+                If rX("offset2") = 1 Then p += ix \ 8
+                If rX("offset2") = 2 Then p += ix Mod 8
+                cOMMAND = ParBlock(p, rX("nb"), If(rX("mb") = -1, 1 << (ix Mod 8), rX("mb")), myComm.Prg)
+                myComm.SetCommand(cmdix, cOMMAND, cmdText)
+            Next
+        Loop
         rX.Close()
         cmdx.Dispose()
-        Dim cOMMAND As List(Of Byte)
     End Sub
     Public Function GetAudioIndexByObj(ByVal obj As String) As Integer
         ' Names not listed return 0. The result becomes the first byte of the audio commands.
@@ -371,6 +379,7 @@ Partial Public Class fPrg
         If myComm.IsRunning Then myComm.StopComm(0, "", "")
     End Sub
     Private Sub CmdMenuHandler()
+        If InvokeRequired Then Invoke(New MethodInvoker(AddressOf CmdMenuHandler)) : Return
         ' Any assignment that fails is skipped and the following ones still run, so one failure
         ' does not leave the rest of the menu unset.
         On Error Resume Next

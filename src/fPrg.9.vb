@@ -186,6 +186,7 @@ Partial Public Class fPrg
     ''' arrives.
     ''' </summary>
     Private Sub ResetStato()
+        If InvokeRequired Then Invoke(New MethodInvoker(AddressOf ResetStato)) : Return
         Dim lsw As ListView
         For adesso As Integer = 1 To 4
             Select Case adesso

@@ -2,7 +2,7 @@ Module mObj
     ' Stato degli oggetti della centrale e blocchi parametri
 
     ''' <summary>
-    ''' Stato dell'elemento it di una lista oggetti (Name famiglia e indice). Senza stato della
+    ''' Stato dell'elemento it di una lista oggetti (Name famiglia e indice), da Stato e obj_map. Senza stato della
     ''' centrale (nessun collegamento) e' non connesso: immagine 0, testo originale (dal Tag), colori
     ''' della lista, testo 1271 nella colonna dello stato.
     ''' </summary>
@@ -14,7 +14,14 @@ Module mObj
             it.SubItems(1).Text = GetTXT(1271, cn)
             Exit Sub
         End If
-        Throw New NotImplementedException("Live panel: state, object and radio commands, test commands, parameters, audio")
+        ' collegato: immagine e testo dello stato (colonna dello stato e nome, che resta nel Tag), colori del livello
+        Dim obj As String = it.Name.TrimEnd("0123456789".ToCharArray), lv As Integer, img As String = ""
+        Dim t As String = StsText(obj, Sts(Maps(obj, pnl, cn), obj, Val(it.Name.Substring(obj.Length)), stato, lv), iml, cn, img)
+        If it.Tag & "" = "" Then it.Tag = it.Text
+        it.Text = it.Tag & ": " & t : it.SubItems(1).Text = t
+        it.ImageIndex = iml.Images.IndexOfKey(img)
+        it.BackColor = If(lv = 1, Color.Red, If(lv = 2, Color.Yellow, it.ListView.BackColor))
+        it.ForeColor = If(lv = 1, Color.White, If(lv = 2, Color.DarkBlue, it.ListView.ForeColor))
     End Sub
     ''' <summary>
     ''' Pulsante it di un box radio (Name oggetto e indice, es. "Al_3"): abilitato; con righe obj_map

@@ -88,3 +88,6 @@ INSERT INTO tbl VALUES (6,24,0,9242,'Sottomenu',0,'',0,0,0,0,0,0),(7,24,1,9243,'
 -- dispositivi radio programmati: tipo diverso da 0
 INSERT INTO tblcalc VALUES (5,13,288,1,255,1,0,1),(6,14,312,1,255,1,0,1);
 COMMIT;
+-- blocco di parametri di Generale (invio e ricezione dal menu di trw1); messaggio vocale (audio:VM) di ogni uscita
+INSERT INTO structd VALUES (3,2,0,1,0,2,27,255,0,0,0);
+INSERT INTO struct VALUES (54,50,4,9266,'Messaggio','audio:VM',NULL,2,0,0,0,0,0,0,0,0,0,0,0,0,NULL,NULL,0,0,NULL,NULL);

@@ -244,3 +244,23 @@ INSERT INTO pnl_cmd VALUES (1,41,'ZO',1,1),(2,41,'ZO',2,1),(3,41,'AR',3,1),(4,41
 INSERT INTO txtsys VALUES (9234,'Menu tastiera','Keypad menu'),(9235,'Voce','Item'),(9236,'Azione','Action'),(9237,'Numero','Number'),
 (9238,'Con codice','Code required'),(9239,'Utente','User'),(9240,'Rilevatore radio','Radio detector'),(9241,'Attuatore radio','Radio actuator'),
 (9242,'Sottomenu','Submenu'),(9243,'Inserisci area','Arm area'),(9244,'Disinserisci area','Disarm area'),(9245,'Attiva uscita','Output on');
+-- Stato delle famiglie della centrale 41 (mObj): una riga obj_map per stato, txt "41:<byte di Stato> lv:<1 rosso, 2 giallo>",
+-- un bit per elemento (vince lo stato piu' alto); obj_sts il testo (id txtsys) di ogni stato (0: nessun bit), obj_sty_sts l'immagine
+INSERT INTO obj_map VALUES (1,'CE',1,'41:0 lv:1'),(2,'ZO',1,'41:2 lv:2'),(3,'ZO',2,'41:3 lv:1'),(4,'US',1,'41:4'),(5,'AR',1,'41:5'),
+(6,'AR',2,'41:6 lv:1'),(7,'FAL',1,'41:8 lv:2'),(8,'FAL',2,'41:9 lv:1'),(9,'Al_',1,'41:8 lv:2'),(10,'Al_',2,'41:9 lv:1'),
+(11,'FAC',1,'41:12 lv:2'),(12,'Ac_',1,'41:12 lv:2'),(13,'AcOut_',1,'41:13');
+INSERT INTO obj_sts VALUES (1,'CE',0,'9260'),(2,'CE',1,'9261'),(3,'ZO',0,'9260'),(4,'ZO',1,'9262'),(5,'ZO',2,'9261'),(6,'US',0,'537'),
+(7,'US',1,'536'),(8,'AR',0,'9263'),(9,'AR',1,'9264'),(10,'AR',2,'9261'),(11,'UT',0,'9260'),(12,'FAL',0,'9260'),(13,'FAL',1,'9262'),
+(14,'FAL',2,'9261'),(15,'Al_',0,'9260'),(16,'Al_',1,'9262'),(17,'Al_',2,'9261'),(18,'FAC',0,'9260'),(19,'FAC',1,'9262'),
+(20,'Ac_',0,'9260'),(21,'Ac_',1,'9262'),(22,'AcOut_',0,'537'),(23,'AcOut_',1,'536');
+INSERT INTO obj_sty VALUES (1,'','AX');
+INSERT INTO obj_sty_sts SELECT 1, id, CASE txt WHEN '9261' THEN 'st_alm.png' WHEN '9262' THEN 'st_exc.png' WHEN '536' THEN 'st_on.png'
+ WHEN '9264' THEN 'st_on.png' ELSE 'st_ok.png' END FROM obj_sts;
+-- comandi: tacita (uno per la centrale), inverti un'uscita (per numero); telecomandi (83) con i nomi degli utenti; messaggi vocali (52)
+INSERT INTO obj_cmd VALUES (7,'CE',1,26,'Tacita allarmi'),(8,'US',3,9,'Inverti');
+INSERT INTO pnl_cmd VALUES (7,41,'CE',7,1),(8,41,'US',8,1);
+INSERT INTO obj VALUES (83,'TC',0,'Telecomandi',9265,0),(52,'VM',0,'Messaggi vocali',9266,0);
+INSERT INTO pnl_obj VALUES (4120,41,'TC',4,0,8,224,0,8,0);
+INSERT INTO eol VALUES (12,6,1,'TC',1,'','Telecomando acquisito');
+INSERT INTO txtsys VALUES (9260,'Riposo','Rest'),(9261,'Allarme','Alarm'),(9262,'Escluso','Bypassed'),(9263,'Disinserita','Disarmed'),
+(9264,'Inserita','Armed'),(9265,'Telecomando','Remote control'),(9266,'Messaggio vocale','Voice message');

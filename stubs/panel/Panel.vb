@@ -173,8 +173,28 @@ Module Panel
         Return r
     End Function
 
+    ' Tabella di stato della centrale 41 (righe obj_map di system/obsys.sql), un bit per elemento: 0 centrale in allarme,
+    ' 2 zone escluse, 3 zone in allarme, 4 uscite attive, 5 aree inserite, 6 aree in allarme, 8 rilevatori radio esclusi,
+    ' 9 in allarme, 12 attuatori radio esclusi, 13 loro uscite attive.
+    ' Effetto dei comandi sugli oggetti: byte di stato, 1 accende o 0 spegne i bit dati (dal dato n), 2 inverte l'elemento
+    ' (dati 1, numero alto, basso); 26 tacita gli allarmi.
+    ReadOnly eff As New Dictionary(Of Integer, Integer()) From {{20, {2, 1, 0}}, {21, {2, 0, 0}}, {22, {5, 1, 1}}, {23, {5, 0, 1}},
+        {24, {4, 1, 0}}, {25, {4, 0, 0}}, {9, {4, 2, 0}}, {140, {8, 1, 0}}, {141, {8, 0, 0}}, {143, {13, 1, 0}}, {144, {13, 0, 0}},
+        {145, {12, 0, 0}}, {146, {12, 1, 0}}}
+
     ' Comandi SetCommand passati alla centrale; 0 eseguito, 1 non disponibile
     Function Exec(c As Integer, d As List(Of Byte)) As Byte
+        Dim e() As Integer = Nothing
+        If eff.TryGetValue(c, e) Then
+            If e(1) = 2 Then
+                Dim n As Integer = d(1) * 256 + d(2) - 1
+                stato(e(0) + n \ 8) = stato(e(0) + n \ 8) Xor CByte(1 << (n Mod 8))
+            End If
+            For i As Integer = e(2) To If(e(1) = 2, -1, d.Count - 1)
+                stato(e(0) + i - e(2)) = If(e(1) = 1, stato(e(0) + i - e(2)) Or d(i), stato(e(0) + i - e(2)) And Not d(i))
+            Next
+            statoNew = True
+        End If
         Select Case c
             Case 15 ' data e ora: giorno, mese, anno-2000, ore, minuti
                 Try
@@ -182,7 +202,12 @@ Module Panel
                 Catch
                     Return 1
                 End Try
-                Ev(3, 0)
+                Ev(3, 0) : Say("clock " & (Now + clockOfs).ToString("yyyy-MM-dd HH:mm"))
+            Case 26
+                For Each b As Integer In {0, 3, 6, 9} : stato(b) = 0 : Next
+                statoNew = True : Ev(5, c)
+            Case 153 ' telecomando acquisito: il suo numero
+                Ev(12, d(0))
             Case 0
                 Return 1
             Case Else
