@@ -62,3 +62,30 @@ Public Class MemTests
         Assert.Equal({New Date(2025, 1, 1).ToString & "|Programmazione modificata|"}, Rows(m))
     End Sub
 End Class
+
+' Scarico della memoria eventi dalla finestra del programma, con lo stand-in
+Public Class MemDownloadTests
+    Inherits LinkTest
+
+    <Fact>
+    Public Sub MemoryDownloadWritesTheMemBesideTheProgramAndOpensIt()
+        Open() : Start()
+        f.btnMem.PerformClick()
+        Till(Function() Application.OpenForms.OfType(Of fMem).Any)
+        Assert.True(Mon(760))
+        Assert.Equal(Pnl("a.mem"), Application.OpenForms.OfType(Of fMem).Single.myMemFile)
+        Assert.Equal(41, File.ReadAllBytes(Pnl("a.mem"))(0))
+    End Sub
+
+    <Fact>
+    Public Sub StopDuringTheMemoryDownload()
+        Open(Nothing, "slow=300") : Start()
+        For i = 1 To 60 : Panel("e 3") : Next
+        Till(Function() Out.Where(Function(l) l.Contains("event 3")).Count >= 60)
+        f.btnMem.PerformClick()
+        Till(Function() f.btnMemStop.Visible)
+        f.btnMemStop.PerformClick()
+        Till(Function() Mon(1934) And f.btnMem.Enabled)
+        Assert.False(File.Exists(Pnl("a.mem")))
+    End Sub
+End Class
