@@ -1,5 +1,3 @@
-Imports System.IO
-Imports System.Reflection
 
 ' Editor del programma (fPrg) sulla centrale 41: alberi, griglia, modifica dei valori, salvataggio
 Public Class EditorTests

@@ -1,4 +1,3 @@
-Imports System.IO
 
 ' Ripristino di emergenza (fFW) dal menu, con lo stand-in della centrale su COM91 in app/t/fw
 Public Class FwTests

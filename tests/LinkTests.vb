@@ -1,4 +1,3 @@
-Imports System.IO
 
 ' fPrg con lo stand-in della centrale su COM81 in app/<TESTROOT>/link
 Public Class LinkTest

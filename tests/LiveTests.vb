@@ -1,4 +1,3 @@
-Imports System.IO
 
 ' Stato della centrale nelle liste e nei box radio, comandi, comandi di test, parametri, audio
 Public Class LiveTests

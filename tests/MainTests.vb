@@ -1,5 +1,3 @@
-Imports System.IO
-Imports System.Reflection
 
 ' Finestra principale e archivio come li usa chi avvia il programma
 Public MustInherit Class UITest

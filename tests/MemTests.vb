@@ -1,4 +1,3 @@
-Imports System.IO
 
 ' Finestra della memoria eventi aperta dall'archivio (fAnag abbina il .prg con lo stesso nome)
 Public Class MemTests

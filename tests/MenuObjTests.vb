@@ -1,5 +1,3 @@
-Imports System.IO
-Imports System.Reflection
 
 ' Albero menu, liste oggetti e box radio dell'editor (centrale 41)
 Public Class MenuObjTests

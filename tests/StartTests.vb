@@ -1,4 +1,3 @@
-Imports System.IO
 
 ' Avvio: primo avvio con allineamento e lingua, log-in, anagrafiche, testi dei log
 Public Class StartTests

@@ -1,9 +1,6 @@
 ' Stand-in for System.Data.OleDb over SQLite (Mono.Data.Sqlite) for Mono, which has no OleDb and
 ' no Jet provider: the .mdb files are SQLite databases. Only the members and the Jet SQL forms
 ' that this program uses are here.
-Imports System.Collections.Generic
-Imports System.Text.RegularExpressions
-Imports Mono.Data.Sqlite
 
 Namespace Global.System.Data.OleDb
 

@@ -9,11 +9,6 @@
 ' Console lines: "e <code> [detail]" records an event, "s <byte> <value>" sets a state byte, "q" quits;
 ' for tests, "d <n>" leaves the next n frames unanswered and "z <n>" receives the next n frames damaged.
 Option Strict Off
-Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
-Imports System.Runtime.InteropServices
-Imports System.Threading
 
 Module Panel
     Dim img As New List(Of Byte), model, fw As Byte
