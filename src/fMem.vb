@@ -16,7 +16,7 @@ Public Class fMem
 
         myEvents = New cEvents(cnMain.ConnectionString)
         Dim b() As Byte = IO.File.ReadAllBytes(myMemFile)
-        Text &= " (" & GetFieldValue("SELECT txt FROM pnl WHERE id=" & b(0).ToString, "txt", cnMain) & ", " & IO.Path.GetFileName(myMemFile)
+        Text &= " (" & GetFieldValue("SELECT txt FROM pnl WHERE id=?", "txt", cnMain, CInt(b(0))) & ", " & IO.Path.GetFileName(myMemFile)
         If myPrgFile <> "" Then Text &= ", " & IO.Path.GetFileName(myPrgFile)
         Text &= ")"
         LoadEvents()
