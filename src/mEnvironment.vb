@@ -66,12 +66,21 @@ Module mEnvironment
     ''' </summary>
     Function GetFieldValue(ByVal sSQL As String, ByVal sField As String, ByVal cn As Data.OleDb.OleDbConnection, ByVal ParamArray args() As Object) As String
         GetFieldValue = ""
-        Dim cmd As New Data.OleDb.OleDbCommand(sSQL, cn)
-        For Each a In args : cmd.Parameters.AddWithValue("@p", a) : Next
-        Dim rd As Data.OleDb.OleDbDataReader = cmd.ExecuteReader
+        Dim rd As Data.OleDb.OleDbDataReader = Q(sSQL, cn, args)
         If rd.Read Then If Not IsDBNull(rd(sField)) Then GetFieldValue = rd(sField).ToString
-        rd.Close() : cmd.Dispose()
+        rd.Close()
     End Function
+    ' comando, lettore ed esecuzione con i parametri '?' in ordine
+    Function Cmd(ByVal sql As String, ByVal cn As Data.OleDb.OleDbConnection, ByVal p() As Object) As Data.OleDb.OleDbCommand
+        Cmd = New Data.OleDb.OleDbCommand(sql, cn)
+        For Each v In p : Cmd.Parameters.AddWithValue("?", v) : Next
+    End Function
+    Function Q(ByVal sql As String, ByVal cn As Data.OleDb.OleDbConnection, ByVal ParamArray p() As Object) As Data.OleDb.OleDbDataReader
+        Return Cmd(sql, cn, p).ExecuteReader
+    End Function
+    Sub X(ByVal sql As String, ByVal cn As Data.OleDb.OleDbConnection, ByVal ParamArray p() As Object)
+        Cmd(sql, cn, p).ExecuteNonQuery()
+    End Sub
     ''' <summary>
     ''' Text of id in the current language (table txt); "" when missing.
     ''' </summary>

@@ -9,16 +9,6 @@ Module mMenu
 
     Public cnMenu As Data.OleDb.OleDbConnection
 
-    Private Function Cmd(ByVal sql As String, ByVal cn As Data.OleDb.OleDbConnection, ByVal p() As Object) As Data.OleDb.OleDbCommand
-        Cmd = New Data.OleDb.OleDbCommand(sql, cn)
-        For Each v In p : Cmd.Parameters.AddWithValue("?", v) : Next
-    End Function
-    Private Function Q(ByVal sql As String, ByVal cn As Data.OleDb.OleDbConnection, ByVal ParamArray p() As Object) As Data.OleDb.OleDbDataReader
-        Return Cmd(sql, cn, p).ExecuteReader
-    End Function
-    Private Sub X(ByVal sql As String, ByVal cn As Data.OleDb.OleDbConnection, ByVal ParamArray p() As Object)
-        Cmd(sql, cn, p).ExecuteNonQuery()
-    End Sub
     ' riga N delle voci del menu, gia' letta
     Private Function MenuRow(ByVal cn As Data.OleDb.OleDbConnection) As Data.OleDb.OleDbDataReader
         Dim n As String = GetParameter(GetFieldValue("SELECT idh FROM struct WHERE idh LIKE '%menu:%'", "idh", cn), "menu:")

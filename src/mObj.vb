@@ -55,14 +55,12 @@ Module mObj
     ' Ogni riga: obj, obj_ord, byte, lv, maxi (pnl_obj), id dell'oggetto.
     Private Function Maps(ByVal obj As String, ByVal pnl As Byte, ByVal cn As Data.OleDb.OleDbConnection) As List(Of Object())
         Maps = New List(Of Object())
-        Dim cm As New Data.OleDb.OleDbCommand("SELECT obj_map.obj, obj_ord, obj_map.txt, maxi, obj.id FROM (obj_map LEFT JOIN pnl_obj ON (pnl_obj.obj=obj_map.obj AND pnl=?)) LEFT JOIN obj ON obj.obj=obj_map.obj WHERE ? IN (obj_map.obj, '') ORDER BY obj_map.obj, obj_ord DESC", cn)
-        cm.Parameters.AddWithValue("@pnl", CInt(pnl)) : cm.Parameters.AddWithValue("@obj", obj)
-        Dim rd As Data.OleDb.OleDbDataReader = cm.ExecuteReader
+        Dim rd As Data.OleDb.OleDbDataReader = Q("SELECT obj_map.obj, obj_ord, obj_map.txt, maxi, obj.id FROM (obj_map LEFT JOIN pnl_obj ON (pnl_obj.obj=obj_map.obj AND pnl=?)) LEFT JOIN obj ON obj.obj=obj_map.obj WHERE ? IN (obj_map.obj, '') ORDER BY obj_map.obj, obj_ord DESC", cn, CInt(pnl), obj)
         Do While rd.Read
             Dim sb As String = GetParameter(rd("txt"), pnl & ":")
             If sb <> "" Then Maps.Add({rd("obj"), CInt(rd("obj_ord")), CInt(sb), Val(GetParameter(rd("txt"), "lv:")), Val(rd("maxi") & ""), Val(rd("id") & "")})
         Loop
-        rd.Close() : cm.Dispose()
+        rd.Close()
     End Function
     Private Function Sts(ByVal m As List(Of Object()), ByVal obj As String, ByVal ix As Integer, ByVal stato As IList(Of Byte), ByRef lv As Integer) As Integer
         lv = 0
@@ -73,12 +71,10 @@ Module mObj
     End Function
     ' Testo (id txtsys in obj_sts.txt) dello stato s di obj; img l'immagine di obj_sty_sts, caricata in iml
     Private Function StsText(ByVal obj As String, ByVal s As Integer, ByVal iml As ImageList, ByVal cn As Data.OleDb.OleDbConnection, ByRef img As String) As String
-        Dim cm As New Data.OleDb.OleDbCommand("SELECT obj_sts.txt, img FROM obj_sts LEFT JOIN obj_sty_sts ON obj_sty_sts.sts=obj_sts.id WHERE obj=? AND obj_ord=?", cn)
-        cm.Parameters.AddWithValue("@obj", obj) : cm.Parameters.AddWithValue("@ord", s)
-        Dim rd As Data.OleDb.OleDbDataReader = cm.ExecuteReader
+        Dim rd As Data.OleDb.OleDbDataReader = Q("SELECT obj_sts.txt, img FROM obj_sts LEFT JOIN obj_sty_sts ON obj_sty_sts.sts=obj_sts.id WHERE obj=? AND obj_ord=?", cn, obj, s)
         StsText = "" : img = ""
         If rd.Read Then StsText = GetTXT(Val(rd("txt") & ""), cn) : img = rd("img") & ""
-        rd.Close() : cm.Dispose()
+        rd.Close()
         If img <> "" And iml IsNot Nothing Then LoadIcoFileName(img, myCfg.DirImgSmall, iml, 0)
     End Function
     ''' <summary>
@@ -86,10 +82,8 @@ Module mObj
     ''' </summary>
     Function GetBlockSingleParameter(ByVal cmdix As Object, ByVal ca As Object, ByVal ixp As Object, ByVal rd As Object, ByVal buf As List(Of Byte)) As List(Of Byte)
         If rd("nb") = 0 Then Return Nothing
-        Dim p As Integer = rd("sb"), i As Integer = Math.Max(ca - 1, 0)
-        If ca > 0 Then p += i * rd("offset") + If(rd("offset2") = 1, i \ 8, If(rd("offset2") = 2, i Mod 8, 0))
-        If ixp > 0 Then p += (ixp - 1) * rd("offsetrip")
-        Return ParBlock(p, rd("nb"), If(rd("mb") = -1, 1 << (i Mod 8), If(rd("mb") = 0, 255, rd("mb"))), buf)
+        Dim mask As Integer = BitMask(Math.Max(ca, 1), rd)
+        Return ParBlock(PrgPos(ca, ixp, rd), rd("nb"), If(mask = 0, 255, mask), buf)
     End Function
     ' Blocco di nb byte da p con la maschera: byte per riga, inizio (alto, basso), maschera, passo 0, righe 0, i byte
     Function ParBlock(ByVal p As Integer, ByVal nb As Integer, ByVal mask As Integer, ByVal buf As List(Of Byte)) As List(Of Byte)

@@ -16,12 +16,7 @@ Module mPrg
     Private ReadOnly aOn() As String = {"8", "High", "AND", "min", "NO", Chr(164)}
     Private ReadOnly aOff() As String = {"4", "Low", "OR", "s", "NC", "-"}
 
-    Private Function Q(ByVal sql As String, ByVal cn As Data.OleDb.OleDbConnection, ByVal ParamArray p() As Object) As Data.OleDb.OleDbDataReader
-        Dim cm As New Data.OleDb.OleDbCommand(sql, cn)
-        For Each v In p : cm.Parameters.AddWithValue("?", v) : Next
-        Q = cm.ExecuteReader : cm.Dispose()
-    End Function
-    Private Function PrgPos(ByVal ix As Integer, ByVal ixp As Integer, ByVal rd As Object) As Integer
+    Function PrgPos(ByVal ix As Integer, ByVal ixp As Integer, ByVal rd As Object) As Integer
         PrgPos = rd("sb")
         If ix > 0 Then
             PrgPos += (ix - 1) * rd("offset")
@@ -43,7 +38,7 @@ Module mPrg
             For j As Integer = 0 To rd("nb") - 1 : buf(p + j) = v And 255 : v = v >> 8 : Next
         End If
     End Sub
-    Private Function BitMask(ByVal ix As Integer, ByVal rd As Object) As Integer
+    Function BitMask(ByVal ix As Integer, ByVal rd As Object) As Integer
         BitMask = rd("mb")
         If BitMask = -1 Then BitMask = 1 << ((ix - 1) Mod 8)
     End Function

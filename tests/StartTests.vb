@@ -58,8 +58,8 @@ Public Class StartTests
     Public Sub EveryRegistryQueryRunsOnTheAlignedDatabase()
         TestEnv.Start()
         For Each t As Integer In [Enum].GetValues(GetType(db.Anagrafiche))
-            For Each q In {mMain.GetSQL(t), mMain.GetSQL(-t)}
-                If q <> "" Then mEnvironment.GetFieldValue(q, "id", cnMain)
+            For Each query In {mMain.GetSQL(t), mMain.GetSQL(-t)}
+                If query <> "" Then mEnvironment.GetFieldValue(query, "id", cnMain)
             Next
         Next
         Assert.Equal("SELECT * FROM att WHERE del<>0", mMain.GetSQL(-db.Anagrafiche.att))
