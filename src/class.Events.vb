@@ -46,15 +46,13 @@ Public Class cEvents
             If cache.TryGetValue(code, ev) Then Return ev
             ev.Code = code : ev.Text = "Evento " & code.ToString : ev.Info = "" : ev.SenderCode = "" : ev.DataDB.Obj = ""
             Try
-                Dim cmd As New OleDbCommand("SELECT eol.txt, eol.cat, eol.obj, eol_cat.id AS cid FROM eol LEFT JOIN eol_cat ON eol.cat=eol_cat.id WHERE eol.id=?", cn)
-                cmd.Parameters.AddWithValue("@id", code)
-                Dim rd As OleDbDataReader = cmd.ExecuteReader
+                Dim rd As OleDbDataReader = Q("SELECT eol.txt, eol.cat, eol.obj, eol_cat.id AS cid FROM eol LEFT JOIN eol_cat ON eol.cat=eol_cat.id WHERE eol.id=?", cn, code)
                 If rd.Read Then
                     If Not IsDBNull(rd("txt")) Then ev.Text = rd("txt").ToString
                     If Not IsDBNull(rd("obj")) Then ev.DataDB.Obj = rd("obj").ToString
                     If Not IsDBNull(rd("cid")) Then ev.DataDB.Cat = rd("cid")
                 End If
-                rd.Close() : cmd.Dispose()
+                rd.Close()
             Catch
             End Try
             cache(code) = ev

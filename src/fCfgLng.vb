@@ -18,11 +18,9 @@ Public Class fCfgLng
     ' testo in tutte le lingue, per chi non ha ancora scelto
     Private Function GetTxtSys(ByVal id As Long, ByVal cn As Data.OleDb.OleDbConnection, ByVal def As String) As String
         If IsNothing(cn) Then Return def
-        Dim cmd As New Data.OleDb.OleDbCommand("SELECT it, en FROM txtsys WHERE id=?", cn)
-        cmd.Parameters.AddWithValue("@id", id)
-        Dim rd As Data.OleDb.OleDbDataReader = cmd.ExecuteReader
+        Dim rd As Data.OleDb.OleDbDataReader = Q("SELECT it, en FROM txtsys WHERE id=?", cn, id)
         If rd.Read Then def = rd("it") & " / " & rd("en")
-        rd.Close() : cmd.Dispose()
+        rd.Close()
         Return def
     End Function
 

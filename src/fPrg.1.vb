@@ -5,11 +5,7 @@ Partial Public Class fPrg
     ''' ix 0 altrimenti): etichetta nella colonna 0, valore nella colonna 1 con i tag di LoadData_AsGrid.
     ''' </summary>
     Private Sub LoadData_AsList(ByVal idP As Long, ByVal ixP As Integer, ByVal cn As OleDb.OleDbConnection, ByVal buf As List(Of Byte), ByVal g As mClasses.cGRD)
-        Dim cm As New OleDb.OleDbCommand("SELECT * FROM struct WHERE del=0 AND idp=? AND view2=? AND adv<=? ORDER BY ord", cn)
-        cm.Parameters.AddWithValue("@idp", idP)
-        cm.Parameters.AddWithValue("@view2", DataExchangeMode.LST)
-        cm.Parameters.AddWithValue("@adv", myCfgPrg.prg_adv)
-        Dim rd As OleDb.OleDbDataReader = cm.ExecuteReader
+        Dim rd As OleDb.OleDbDataReader = Q("SELECT * FROM struct WHERE del=0 AND idp=? AND view2=? AND adv<=? ORDER BY ord", cn, idP, DataExchangeMode.LST, myCfgPrg.prg_adv)
         ' colonne aggiunte fuori da ColumnHeaderSelect, come in LoadData_AsGrid
         g.SelectionMode = DataGridViewSelectionMode.CellSelect
         If rd.HasRows Then g.Columns.Add("", "") : g.Columns.Add("", "")
@@ -50,7 +46,6 @@ Partial Public Class fPrg
             Next
         Loop
         rd.Close()
-        cm.Dispose()
         If g.Columns.Count = 0 Then Exit Sub
         g.Columns(0).DefaultCellStyle = g.ColumnHeadersDefaultCellStyle
         g.Columns(0).AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
@@ -68,10 +63,7 @@ Partial Public Class fPrg
         Dim c As DataGridViewCell = grd.CurrentCell
         If IsNothing(c) Then Exit Sub
         If c.ColumnIndex = 0 Then Exit Sub
-        Dim cm As New OleDb.OleDbCommand("SELECT * FROM tbl WHERE idp=? AND map=? AND maxi>0", myCN)
-        cm.Parameters.AddWithValue("@idp", Val(GetParameter(c.Tag, "tbl:")))
-        cm.Parameters.AddWithValue("@map", Val(GetParameter(c.Tag, "value:")))
-        Dim rd As OleDb.OleDbDataReader = cm.ExecuteReader
+        Dim rd As OleDb.OleDbDataReader = Q("SELECT * FROM tbl WHERE idp=? AND map=? AND maxi>0", myCN, Val(GetParameter(c.Tag, "tbl:")), Val(GetParameter(c.Tag, "value:")))
         If rd.Read Then
             ' stesso indice di lsw_ItemCheck
             Dim ix As Integer = Val(GetParameter(c.Tag, "ix:"))
@@ -93,7 +85,6 @@ Partial Public Class fPrg
             LoadingData = False
         End If
         rd.Close()
-        cm.Dispose()
     End Sub
     ''' <summary>
     ''' Gli elementi 1..maxi della famiglia nel suo gruppo di lsw (Tag "maxi|singolare"): Name famiglia

@@ -12,9 +12,7 @@ Public Class fPrgEdit
     Private aMap As New List(Of Integer)
 
     Private Function GetRow() As Data.OleDb.OleDbDataReader
-        Dim cmd As New Data.OleDb.OleDbCommand("SELECT * FROM struct WHERE id=?", myCN)
-        cmd.Parameters.AddWithValue("@id", Val(GetParameter(myData, "id:")))
-        GetRow = cmd.ExecuteReader : GetRow.Read() : cmd.Dispose()
+        GetRow = Q("SELECT * FROM struct WHERE id=?", myCN, Val(GetParameter(myData, "id:"))) : GetRow.Read()
     End Function
 
     Private Sub fPrgEdit_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -25,13 +23,11 @@ Public Class fPrgEdit
         Dim rd = GetRow()
         ' scelta (type 3 e 4), testo o codice (type 1 con tbl 2 o 1/3/5), numero negli altri casi
         If rd("type") = 3 Or rd("type") = 4 Then
-            Dim cmd As New Data.OleDb.OleDbCommand("SELECT map, txt FROM tbl WHERE idp=? ORDER BY map", myCN)
-            cmd.Parameters.AddWithValue("@idp", tbl)
-            Dim r As Data.OleDb.OleDbDataReader = cmd.ExecuteReader
+            Dim r As Data.OleDb.OleDbDataReader = Q("SELECT map, txt FROM tbl WHERE idp=? ORDER BY map", myCN, tbl)
             Do While r.Read
                 aMap.Add(r("map")) : cmb.Items.Add(r("txt") & "")
             Loop
-            r.Close() : cmd.Dispose()
+            r.Close()
             cmb.SelectedIndex = aMap.IndexOf(Val(v))
             cmb.Visible = True : ActiveControl = cmb
         ElseIf rd("type") = 1 And rd("nb") > 0 And (tbl = 1 Or tbl = 2 Or tbl = 3 Or tbl = 5) Then

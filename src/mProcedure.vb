@@ -28,11 +28,9 @@ Module mProcedure
     ''' sField vale obj; "" senza riga.
     ''' </summary>
     Function Prg_GetObjTxt2(ByVal obj As String, ByVal ix As Integer, ByVal prg As Object, ByVal sField As String) As String
-        Dim cmd As New Data.OleDb.OleDbCommand("SELECT * FROM pnl_obj WHERE pnl=? AND " & sField & "=?", cnMain)
-        cmd.Parameters.AddWithValue("@pnl", CInt(prg(0))) : cmd.Parameters.AddWithValue("@obj", obj)
-        Dim rd As Data.OleDb.OleDbDataReader = cmd.ExecuteReader
+        Dim rd As Data.OleDb.OleDbDataReader = Q("SELECT * FROM pnl_obj WHERE pnl=? AND " & sField & "=?", cnMain, CInt(prg(0)), obj)
         Prg_GetObjTxt2 = ""
         If rd.Read Then Prg_GetObjTxt2 = Prg_GetObjTxt(ix, rd("tbl"), rd("nb"), rd("sb"), rd("offset"), prg)
-        rd.Close() : cmd.Dispose()
+        rd.Close()
     End Function
 End Module
