@@ -10,6 +10,7 @@ Public Class cComm2
     Public Stato As New List(Of Byte)   ' tabella di stato della centrale
     Public Memory As New List(Of Byte)  ' memoria eventi: tipo di centrale, poi eventi di EVLEN byte (file .mem)
     Public Audio As New List(Of Byte)   ' audio ricevuto: indice, numero (2), lunghezza (4), 4 riservati, poi il file
+    Public Blocks As New ConcurrentQueue(Of List(Of Byte)) ' blocchi di parametri ricevuti (43), uno per log eLogId.Shift
     Public ID As Long                   ' impianto
     Public HalfDuplex As Boolean        ' True: un comando chiesto durante un altro aspetta in coda; False: e' rifiutato
     Public TestMode As Boolean          ' True: traccia delle trame nel monitor
@@ -182,7 +183,7 @@ Public Class cComm2
                 If r(0) = 0 Then LogId(eLogId.CB_SetPar, c.Text) Else Log(-39, c.Text)
             Case 43
                 r = Xfer(eFrm.PAR_READ, c.Data)
-                If r(0) = 0 AndAlso ApplyBlock(r) Then LogId(eLogId.Shift, c.Text) Else Log(30, c.Text)
+                If r(0) = 0 AndAlso r.Count > 1 Then Blocks.Enqueue(r.GetRange(1, r.Count - 1)) : LogId(eLogId.Shift, c.Text) Else Log(30, c.Text)
             Case 124 : SendAudio(c.Data)
             Case 126 : RecvAudio(c.Data)
             Case Else
@@ -260,21 +261,6 @@ Public Class cComm2
         SetList(Memory, m)
         Log(55) : LogId(eLogId.COMPLETED)
     End Sub
-    ' Il blocco di parametri della risposta (dal byte 1, come fPrg.WriteBlockPrg) scritto in Prg; il byte 1 e' la versione fw.
-    Private Function ApplyBlock(a As List(Of Byte)) As Boolean
-        If a.Count < 7 Then Return False
-        Dim nb As Integer = a(1), off As Integer = a(2) * 256 + a(3), mask As Integer = a(4), stride As Integer = a(5), rows As Integer = a(6)
-        Dim n As Integer = Math.Max(rows, 1)
-        If nb = 0 OrElse off + nb + (n - 1) * stride > Prg.Count OrElse 7 + nb + n - 1 > a.Count Then Return False
-        For r As Integer = 0 To n - 1
-            For j As Integer = 0 To nb - 1
-                Dim p As Integer = off + j + r * stride
-                Prg(p) = (Prg(p) And Not mask) Or (a(7 + j + r) And mask)
-            Next
-        Next
-        If rows = 0 And off <= 1 And off + nb > 1 Then Log(-100, "Versione fw " & FwText(Prg(1)))
-        Return True
-    End Function
     ' d: indice, numero (2), poi il file .wav
     Private Sub SendAudio(d As List(Of Byte))
         If d.Count < 3 Then Log(72) : Exit Sub

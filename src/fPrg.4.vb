@@ -186,6 +186,7 @@ Partial Public Class fPrg
         trw1.Name = "trw1"
         trw1.Dock = DockStyle.Fill
         trw1.ImageList = iml16
+        trw1.ContextMenuStrip = cmnuTRW1
         ' A node's FullPath joins its ancestors' texts with this separator.
         trw1.PathSeparator = " " & Chr(187) & " "
         trw1.Show()

@@ -299,6 +299,7 @@ Partial Public Class fPrg
         'TXT
         GetAllTXT(Me, Nothing, cnMain)
         GetAllTXT(cmnuGRD, Nothing, cnMain)
+        GetAllTXT(cmnuTRW1, Nothing, cnMain)
         GetAllTXT(cmnuTRW2, Nothing, cnMain)
         lbl.Tag = lbl.Text
 

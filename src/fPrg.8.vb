@@ -268,6 +268,12 @@ Partial Public Class fPrg
                         statoOld.AddRange(myComm.Stato)
                     Case mConst.eLogId.ExportAudio
                     Case mConst.eLogId.Shift
+                        Dim blk As List(Of Byte) = Nothing
+                        If myComm.Blocks.TryDequeue(blk) Then
+                            Dim buf() As Byte = myComm.Prg.ToArray
+                            WriteBlockPrg(blk, buf)
+                            For i As Integer = 0 To buf.Length - 1 : myComm.Prg(i) = buf(i) : Next
+                        End If
                         RefreshNode()
                     Case mConst.eLogId.SAVEPRG
                         Try

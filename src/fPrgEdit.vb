@@ -36,10 +36,8 @@ Public Class fPrgEdit
             txt.Text = v
             txt.Visible = True : ActiveControl = txt
         Else
-            ' campo di nb byte (di un byte, entro la maschera); 65535 per un valore calcolato
-            Dim mb As Integer = rd("mb")
-            num.Maximum = If(rd("nb") = 0, 65535, 256 ^ rd("nb") - 1)
-            If rd("nb") = 1 And mb > 0 And mb < 255 Then num.Maximum = mb \ (mb And -mb)
+            ' campo di nb byte (di un byte, entro la maschera); per un valore calcolato il piu' grande che la formula tiene
+            num.Maximum = If(rd("nb") = 0, Prg_GetMaxValueCalc(rd("tblcalc"), myCN), MaxNum(rd))
             num.Value = Math.Min(Val(v), num.Maximum)
             num.Visible = True : ActiveControl = num
         End If

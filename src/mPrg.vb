@@ -30,6 +30,12 @@ Module mPrg
         For j As Integer = rd("nb") - 1 To 0 Step -1 : GetNum = GetNum * 256 + buf(p + j) : Next
         If rd("nb") = 1 And mb > 0 And mb < 255 Then GetNum = (GetNum And mb) \ (mb And -mb)
     End Function
+    ' Il numero piu' grande del campo: nb byte, o i bit della maschera di un byte
+    Function MaxNum(ByVal rd As Object) As Long
+        Dim mb As Integer = rd("mb")
+        If rd("nb") = 1 And mb > 0 And mb < 255 Then Return mb \ (mb And -mb)
+        Return 256 ^ rd("nb") - 1
+    End Function
     Private Sub SetNum(ByVal v As Long, ByVal ix As Integer, ByVal ixp As Integer, ByVal rd As Object, ByVal buf As List(Of Byte))
         Dim p As Integer = PrgPos(ix, ixp, rd), mb As Integer = rd("mb")
         If rd("nb") = 1 And mb > 0 And mb < 255 Then
@@ -121,6 +127,15 @@ Module mPrg
         Loop
         rd.Close()
     End Sub
+    ''' <summary>
+    ''' Il valore piu' grande che Prg_SetValueCalc scrive intero: ogni campo al suo massimo, il resto sotto il mul
+    ''' del campo sopra (es. minuti e secondi di un byte: 255 * 60 + 59).
+    ''' </summary>
+    Function Prg_GetMaxValueCalc(ByVal tblcalc As Object, ByVal cn As Data.OleDb.OleDbConnection) As Long
+        Dim rd = Q("SELECT * FROM tblcalc WHERE idp=? ORDER BY mul", cn, Val(tblcalc & ""))
+        Do While rd.Read : Prg_GetMaxValueCalc = MaxNum(rd) * rd("mul") + Math.Min(Prg_GetMaxValueCalc, rd("mul") - 1) : Loop
+        rd.Close()
+    End Function
     ''' <summary>
     ''' True (riga o nodo in grigio, elemento non programmato) quando la formula tblcalc2 da' 0.
     ''' </summary>
