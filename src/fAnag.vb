@@ -194,6 +194,8 @@ Public Class fAnag
     Private Sub fAnag_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' F5/F2 arrivano a fAnag_KeyDown anche con il fuoco sulla lista
         KeyPreview = True
+        ' Mono: la casella del filtro prende la larghezza preferita del TextBox (0); tiene quella del disegno
+        txtF1.Control.MinimumSize = New Size(150, 0)
         Set_Toolbar_Size(tlb, myCfgGeneral.icon_size)
         Set_Toolbar_MDI(tlb, myCfgGeneral.mdi)
 

@@ -480,5 +480,7 @@ Partial Public Class fPrg
                 End If
             Next
         End If
+        ' Mono non ridispone la barra principale quando i pulsanti uniti cambiano visibilita'
+        If myCfgGeneral.mdi And fMain.ActiveMdiChild Is Me Then fMain.tlb.PerformLayout()
     End Sub
 End Class
