@@ -28,7 +28,7 @@ Public Class fMain
         If Not e.Cancel Then RevertTlb()
     End Sub
     ' RevertMerge di una barra non unita: .NET da' False, Mono solleva ArgumentNullException
-    Private Sub RevertTlb()
+    Friend Sub RevertTlb()
         Try
             ToolStripManager.RevertMerge(tlb)
         Catch ex As ArgumentNullException

@@ -82,10 +82,10 @@ Module mEnvironment
         Cmd(sql, cn, p).ExecuteNonQuery()
     End Sub
     ''' <summary>
-    ''' Text of id in the current language (table txt); "" when missing.
+    ''' Text of id in the current language (table txt); "" when missing or without an open connection.
     ''' </summary>
     Function GetTXT(ByVal id As Long, ByVal cn As Data.OleDb.OleDbConnection) As String
-        If IsNothing(cn) Then Return ""
+        If IsNothing(cn) OrElse cn.State <> ConnectionState.Open Then Return ""
         Return GetFieldValue("SELECT txt FROM txt WHERE id=?", "txt", cn, id)
     End Function
     ''' <summary>

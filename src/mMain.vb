@@ -605,8 +605,6 @@ Module mMain
     ''' mdi is used as a Boolean, and non-zero means child toolbars are merged into the main one.
     ''' </summary>
     Sub Set_MainToolbar_MDI(ByVal mdi As Integer)
-        ' Mono: RevertMerge throws when the main toolbar holds no merge yet
-        On Error Resume Next
         fMain.tlb.Visible = mdi
         '
         If IsNothing(fMain.ActiveMdiChild) = False And mdi Then
@@ -615,15 +613,15 @@ Module mMain
                     Dim f As fAnag = fMain.ActiveMdiChild
                     ' The previous child's items are removed before the active child's toolbar is
                     ' merged.
-                    ToolStripManager.RevertMerge(fMain.tlb)
+                    fMain.RevertTlb()
                     ToolStripManager.Merge(f.tlb, fMain.tlb)
                 Case "fprg"
                     Dim f As fPrg = fMain.ActiveMdiChild
-                    ToolStripManager.RevertMerge(fMain.tlb)
+                    fMain.RevertTlb()
                     ToolStripManager.Merge(f.tlb, fMain.tlb)
                 Case "fmem"
                     Dim f As fMem = fMain.ActiveMdiChild
-                    ToolStripManager.RevertMerge(fMain.tlb)
+                    fMain.RevertTlb()
                     ToolStripManager.Merge(f.tlb, fMain.tlb)
             End Select
         End If

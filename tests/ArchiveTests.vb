@@ -84,12 +84,17 @@ Public Class ArchiveTests
         Assert.True(f.lsw.Items(1).Selected)
     End Sub
 
+    ' la casella del filtro (unita nella barra principale) tiene la sua larghezza; Invio filtra, vuota tutti
     <Fact>
-    Public Sub FilterShowsShownOverTotal()
-        Dim f = Anag("a.prg", "b.prg", "c.mem")
-        f.txtF1.Text = "B"
-        f.cmnuFilter.PerformClick()
-        Assert.Equal(GetTXT(3042, cnMain) & ": 1/3", f.sbCount.Text)
+    Public Sub FilterBoxTypedThenEnter()
+        Dim f = Anag("casa rossi.prg", "casa bianchi.prg", "ufficio.prg")
+        Assert.True(Main.tlb.Items.Contains(f.txtF1) And f.txtF1.Control.Width = 150)
+        For Each w In {"casa", "", "garage"}
+            f.txtF1.Text = w
+            GetType(Control).GetMethod("WndProc", NP).Invoke(f.txtF1.Control, {Message.Create(f.txtF1.Control.Handle, &H102, 13, 0)})
+            Assert.Equal(If(w = "casa", 2, If(w = "", 3, 0)), f.lsw.Items.Count)
+        Next
+        Assert.Equal(GetTXT(3042, cnMain) & ": 0/3", f.sbCount.Text)
     End Sub
 
     <Fact>

@@ -1,45 +1,7 @@
 
 ' Editor del programma (fPrg) sulla centrale 41: alberi, griglia, modifica dei valori, salvataggio
 Public Class EditorTests
-    Inherits UITest
-    Implements IDisposable
-    Private f As fPrg
-    ' le modifiche lasciate da un test si perdono: la chiusura di fMain non chiede nulla
-    Private Sub Drop() Implements IDisposable.Dispose
-        If f IsNot Nothing Then f.GetType.GetField("SomethingToSave", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, False)
-        MyBase.Dispose()
-    End Sub
-    ' nuovo programma nell'archivio (casa.prg, copia di 41.prg, impianto "Rossi"), aperto dall'archivio
-    Private Sub Open()
-        Boot()
-        Call New Data.OleDb.OleDbCommand("UPDATE impianti SET name='Rossi' WHERE id=0", cnMain).ExecuteNonQuery()
-        Main.mnuAnag.PerformClick()
-        Dim a As fAnag = Main.ActiveMdiChild
-        a.btnNew.PerformClick() : Pump(700) : EndEdit(a, "casa")
-        a.btnEdit.PerformClick()
-        f = Main.ActiveMdiChild
-    End Sub
-    Private Function M(n As String) As Object
-        Dim t = f.GetType, b = BindingFlags.NonPublic Or BindingFlags.Instance
-        Return If(t.GetProperty(n, b)?.GetValue(f), t.GetField(n, b).GetValue(f))
-    End Function
-    Private Function Grd() As DataGridView
-        Return M("grd")
-    End Function
-    Private Function Trw2() As TreeView
-        Return M("trw2")
-    End Function
-    Private Function Prg() As List(Of Byte)
-        Return M("myComm").Prg
-    End Function
-    Private Function Col(c As Integer) As String()
-        Return Grd.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(c).Value & "")).ToArray
-    End Function
-    Private Sub Sel(trw As String, ParamArray path() As Integer)
-        Dim n As TreeNodeCollection = M(trw).Nodes, nd As TreeNode = Nothing
-        For Each i In path : nd = n(i) : n = nd.Nodes : Next
-        M(trw).SelectedNode = nd : Pump(50)
-    End Sub
+    Inherits PrgTest
     ' tasti e doppio clic come li passa il ciclo dei messaggi (PreProcessMessage, poi WndProc)
     Private Sub Send(ParamArray w() As Message)
         For Each m1 In w
@@ -69,7 +31,7 @@ Public Class EditorTests
 
     <Fact>
     Public Sub OpenFromTheArchiveShowsTheTreesAndTheValuesOfTheBytes()
-        Open()
+        Open(Sub() Call New Data.OleDb.OleDbCommand("UPDATE impianti SET name='Rossi' WHERE id=0", cnMain).ExecuteNonQuery())
         Assert.Equal("Rossi - Programmazione (AX41, casa.prg)", f.Text)
         Assert.Equal("Centrale » Generale", f.lblPath.Text)
         Assert.Equal({"AX41", "******", "8", "#00C000", "", "¤", "s", "1"}, Col(1))
@@ -119,6 +81,19 @@ Public Class EditorTests
         Grd.CurrentCell = Grd.Rows(1).Cells(6) : Press(Keys.F2)
         e = Editor() : e.num.Value = 125 : Ok(e)
         Assert.Equal({2, 5}, {Prg(121), Prg(129)})
+    End Sub
+
+    ' il valore calcolato piu' grande che i campi tengono (255 min 59 s) e' quello che si salva e si riapre
+    <Fact>
+    Public Sub TheLargestCalculatedValueIsSavedAsShown()
+        Open()
+        Sel("trw1", 0, 1)
+        Grd.CurrentCell = Grd.Rows(1).Cells(6) : Press(Keys.F2)
+        Dim e = Editor() : e.num.Value = e.num.Maximum : Ok(e)
+        Assert.Equal("15359", Grd.Rows(1).Cells(6).Value)
+        f.btnSave.PerformClick() : f.Close()
+        OpenFile(Pnl("casa.prg")) : Sel("trw1", 0, 1)
+        Assert.Equal("15359", Col(6)(1))
     End Sub
 
     <Fact>
@@ -197,7 +172,7 @@ Public Class EditorTests
         Assert.Equal({0, 8}, Prg.Skip(112).Take(2).Select(Function(b) b And 8))
         Assert.Equal("Area 4 - Garage", Trw2.Nodes(3).Text)
         f.cmnuTrw2Reset.PerformClick()
-        Assert.Equal(File.ReadAllBytes(Path.Combine(myCfg.DirSys, "41.prg")), Prg.ToArray)
+        Assert.Equal(File.ReadAllBytes(Named), Prg.ToArray)
         Assert.Equal(SystemColors.GrayText, Trw2.Nodes(3).ForeColor)
     End Sub
 

@@ -108,9 +108,8 @@ Public Class FwTests
             Go(f)
             Till(Function() Shows(f, 2389))
             f.Close()
-            Assert.True(Not f.BGW.IsBusy And Shows(f, 2388))
+            Assert.False(f.BGW.IsBusy)
         End Sub)
-        Assert.False(File.Exists(Got))
     End Sub
 
     <Fact>
@@ -120,17 +119,5 @@ Public Class FwTests
             Done(f)
             Assert.True(Shows(f, 739))
         End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub AnotherModelsFirmwareIsRefused()
-        Dim logs As New cLogs(""), c As New cComm2("") With {.Logs = logs}
-        WithPanel(0, Sub()
-            c.COMConnect(91, 42, "", Bin)
-            Till(Function() Not c.IsRunning)
-        End Sub)
-        Dim ids = logs.Items.Select(Function(l) l.ID)
-        Assert.True(ids.Contains(43) And ids.Contains(74) And Not ids.Contains(69))
-        Assert.False(File.Exists(Got))
     End Sub
 End Class

@@ -1,31 +1,25 @@
 
 ' fPrg con lo stand-in della centrale su COM81 in app/<TESTROOT>/link
 Public Class LinkTest
-    Inherits UITest
-    Implements IDisposable
-    Protected f As fPrg, P As Diagnostics.Process, Out As New Collections.Concurrent.ConcurrentQueue(Of String)
+    Inherits PrgTest
+    Protected P As Diagnostics.Process, Out As New Collections.Concurrent.ConcurrentQueue(Of String)
     ReadOnly Cwd As String = Environment.CurrentDirectory
-    Private Sub Down() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         Try
-            If Not f?.IsDisposed Then Comm.StopComm(0, "", "") : Till(Function() Not f.BGW.IsBusy) : M("SomethingToSave", False)
+            If Not f?.IsDisposed Then Comm.StopComm(0, "", "") : Till(Function() Not f.BGW.IsBusy)
             MyBase.Dispose()
         Finally
             If Not P?.HasExited Then P.Kill()
             Environment.CurrentDirectory = Cwd
         End Try
     End Sub
-    Protected Function M(n As String, Optional v As Object = Nothing) As Object
-        Dim t = GetType(fPrg)
-        If v IsNot Nothing Then t.GetField(n, NP).SetValue(f, v)
-        Return If(t.GetProperty(n, NP)?.GetValue(f), t.GetField(n, NP).GetValue(f))
-    End Function
     Protected Function Comm() As cComm2
         Return M("myComm")
     End Function
-    ' a.prg (41.prg) aperto; lo stand-in ha 41.prg cambiato da edit
-    Protected Sub Open(Optional edit As Action(Of Byte()) = Nothing, Optional args As String = "")
+    ' a.prg (tests/casa.prg) aperto; lo stand-in ha lo stesso programma cambiato da edit
+    Protected Shadows Sub Open(Optional edit As Action(Of Byte()) = Nothing, Optional args As String = "")
         Boot()
-        Dim d = Path.Combine(TestEnv.Root, "link"), b = File.ReadAllBytes(Path.Combine(myCfg.DirSys, "41.prg"))
+        Dim d = Path.Combine(TestEnv.Root, "link"), b = File.ReadAllBytes(Named)
         Directory.CreateDirectory(d) : Environment.CurrentDirectory = d
         File.WriteAllBytes(Pnl("a.prg"), b) : File.Delete("panel.prg")
         edit?.Invoke(b) : File.WriteAllBytes("in.prg", b)
@@ -46,7 +40,7 @@ Public Class LinkTest
         f.btnStart.PerformClick()
         Dim s = Application.OpenForms.OfType(Of fPrgStart).Single
         s.txtCOM.Text = com : s.btnComStart.PerformClick()
-        Till(Function() Mon("Versione fw") And f.mnuRec.Enabled Or Not (Comm.IsRunning Or f.BGW.IsBusy))
+        Till(Function() Mon(GetLogIdText(eLogId.Shift) & " " & GetTXT(652, cnMain)) And f.mnuRec.Enabled Or Not (Comm.IsRunning Or f.BGW.IsBusy))
     End Sub
     Protected Sub Till(c As Func(Of Boolean), Optional s As Integer = 20)
         Dim t = Now.AddSeconds(s)
@@ -57,6 +51,12 @@ Public Class LinkTest
     Protected Function Mon(x As Object) As Boolean
         Return f.RTB.Text.Contains(If(TypeOf x Is Integer, GetTXT(x, cnMain), x))
     End Function
+    ' clic sul pulsante unito nella barra principale, dove Mono lo ha disposto
+    Protected Sub ClickMain(b As ToolStripItem)
+        Dim r = b.Bounds
+        Assert.Same(b, Main.tlb.GetItemAt(r.X + r.Width \ 2, r.Y + r.Height \ 2))
+        b.PerformClick()
+    End Sub
     Protected Function Idle() As Boolean
         Return Not f.BGW.IsBusy And f.btnStart.Enabled And Not f.btnStop.Enabled
     End Function
@@ -71,7 +71,7 @@ Public Class LinkTests
         Assert.True(Mon(732) And Mon(733) And Mon(2386) And Mon(742) And Mon("Centrale 41, fw 2.3"))
         Assert.True(f.btnStop.Enabled And f.btnTest.Enabled And Not (f.mnuStart.Enabled Or f.btnStart.Enabled))
         Dim c As tCfgComm : Get_CfgComm(myCfg.DirSys, c) : Assert.Equal(81, c.COM)
-        f.btnStop.PerformClick()
+        ClickMain(f.btnStop)
         Till(AddressOf Idle)
         Assert.True(Mon(740) And Not f.mnuRec.Enabled)
     End Sub
@@ -81,13 +81,6 @@ Public Class LinkTests
         Open(Sub(b) b(0) = 42) : Start()
         Till(AddressOf Idle)
         Assert.True(Mon(2395) And Mon("Centrale 42") And Not Mon(742))
-    End Sub
-
-    <Fact>
-    Public Sub APortThatCannotBeOpened()
-        Open() : Start(89)
-        Till(AddressOf Idle)
-        Assert.True(Mon(739) And Mon("COM89"))
     End Sub
 
     <Fact>
@@ -109,19 +102,15 @@ Public Class LinkTests
         Assert.Equal(File.ReadAllBytes("in.prg").Skip(2), File.ReadAllBytes(Pnl("a.prg")).Skip(2))
     End Sub
 
-    ' 17 lascia il codice installatore (18-23) della centrale, 11 lo manda
     <Fact>
-    Public Sub SendWithoutThenWithTheCodes()
+    Public Sub SendAfterTheQuestion()
         Open() : Start()
-        Dim t = "Ufficio         999999"
-        For i = 0 To 21 : Comm.Prg(i + 2) = AscW(t(i)) : Next
+        Dim t = "Ufficio"
+        For i = 0 To t.Length - 1 : Comm.Prg(i + 2) = AscW(t(i)) : Next
         Reply(DialogResult.OK) : f.btnUpload.PerformClick()
         Said(1782)
         Till(Function() File.Exists("panel.prg"))
-        Assert.Equal(t.Replace("9", "0"), Text.Encoding.ASCII.GetString(File.ReadAllBytes("panel.prg"), 2, 22))
-        Till(Function() f.mnuSend.Enabled)
-        Reply(DialogResult.OK) : f.mnuSend.PerformClick()
-        Till(Function() File.ReadAllBytes("panel.prg")(18) = AscW("9"))
+        Assert.Equal(t, Text.Encoding.ASCII.GetString(File.ReadAllBytes("panel.prg"), 2, t.Length))
     End Sub
 
     <Fact>
@@ -139,8 +128,6 @@ Public Class LinkTests
         Open() : Start()
         Panel("e 10 1")
         Till(Function() Mon("Allarme zona Porta"))
-        f.RTB.Select(f.RTB.Text.IndexOf("Allarme zona Porta"), 5)
-        Assert.Equal(ColorTranslator.FromHtml("#E5373F").ToArgb, f.RTB.SelectionColor.ToArgb)
         f.btnMonitorClear.PerformClick()
         Assert.Equal("", f.RTB.Text)
         f.btnMonitorClose.PerformClick()

@@ -23,10 +23,6 @@ Public Class LiveTests
         Go(f.btnTest)
         Return Application.OpenForms.OfType(Of fPrgCmd).Single
     End Function
-    Private Sub Sel(trw As String, ParamArray p() As Integer)
-        Dim n As TreeNodeCollection = M(trw).Nodes
-        For Each i In p : M(trw).SelectedNode = n(i) : n = n(i).Nodes : Next
-    End Sub
     Private Function Cell(c As Integer) As DataGridViewCell
         Return CType(M("grd"), DataGridView).Rows(0).Cells(c)
     End Function
@@ -101,24 +97,41 @@ Public Class LiveTests
         Next
     End Sub
 
-    ' celle (Generale) e nodi dei due alberi (Generale, Area 2), nei due sensi; versione fw chiesta dopo il primo stato
+    ' celle (Generale) e nodi dei due alberi (Generale dal menu di trw1, Area 2), nei due sensi; la versione fw chiesta dopo il primo stato va nel byte 1
     <Fact>
     Public Sub ParametersOfCellsAndTreeNodes()
         Open(Sub(b)
                  Text.Encoding.ASCII.GetBytes("Casa").CopyTo(b, 2) : b(176) = 66
              End Sub)
         Start()
-        Assert.True(Mon("Versione fw 2.3") And Heard("PAR_READ"))
+        Assert.Equal(23, Comm.Prg(1))
         CType(M("grd"), DataGridView).CurrentCell = Cell(1)
         Go(f.cmnuGrdRec)
         Till(Function() Cell(1).Value = "Casa")
         Got(2, "Zeta") : Go(f.cmnuGrdSend)
         Till(Function() Got(2, "Zeta"))
-        Got(18, "777777") : Go(f.cmnuTrw1Send)
+        Dim cm As ContextMenuStrip = M("trw1").ContextMenuStrip
+        Assert.Equal({"Ricevi blocco programmazione", "Invia blocco programmazione"}, Texts(cm.Items))
+        Got(18, "777777") : Go(cm.Items("cmnuTrw1Send"))
         Till(Function() Got(18, "777777"))
+        Got(2, "Xxxx") : Go(cm.Items("cmnuTrw1Rec"))
+        Till(Function() Cell(1).Value = "Zeta")
         Sel("trw1", 0, 2) : Sel("trw2", 1)
         Go(f.cmnuTrw2Rec)
         Till(Function() Comm.Prg(176) = 66)
+    End Sub
+
+    ' un blocco ricevuto con righe e maschera (WriteBlockPrg): la riga r dal byte r dei dati, solo i bit della maschera
+    <Fact>
+    Public Sub AReceivedBlockWithRowsAndAMask()
+        Open(Sub(b)
+                 b(320) = &H12 : b(336) = &H34 : b(352) = &H56
+             End Sub)
+        Start()
+        For Each i In {320, 336, 352} : Comm.Prg(i) = &HA0 : Next
+        Comm.SetCommand(43, New List(Of Byte) From {1, 1, 64, &HF, 16, 3, 0, 0, 0}, "")
+        Till(Function() Comm.Prg(352) = &HA6)
+        Assert.Equal({&HA2, &HA4, &HA6}, {Comm.Prg(320), Comm.Prg(336), Comm.Prg(352)}.Select(Function(x) CInt(x)))
     End Sub
 
     <Fact>

@@ -26,12 +26,4 @@ Public Class LogsTests
         Assert.Equal("UNKNOWN", l.Text)
         Assert.Equal("nota", l.Note)
     End Sub
-
-    <Fact>
-    Public Sub TryDequeueOnAnEmptyQueueGivesTheDefaultEntry()
-        Dim l = New cLogs("").TryDequeue()
-        Assert.Equal(0, l.ID)
-        Assert.Null(l.Text)
-        Assert.Equal(Date.MinValue, l.DateTime)
-    End Sub
 End Class

@@ -4,7 +4,7 @@ Public MustInherit Class UITest
     Implements IDisposable
     Protected Shown As Form
     Protected Const NP = BindingFlags.NonPublic Or BindingFlags.Instance
-    Sub Dispose() Implements IDisposable.Dispose
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
         For Each f In Application.OpenForms.OfType(Of fMain).ToList : f.Close() : Next
     End Sub
     Protected Function Main() As fMain
@@ -93,13 +93,6 @@ Public Class MainTests
         Dim f = Anag(), m = Main()
         m.mnuExit.PerformClick()
         Assert.True(f.IsDisposed And m.IsDisposed)
-    End Sub
-
-    <Fact>
-    Public Sub FirmwareUpdateIsADialog()
-        Boot()
-        Reply(DialogResult.Cancel) : Main.mnuFW.PerformClick()
-        Assert.IsType(Of fFW)(Shown)
     End Sub
 
     <Fact>

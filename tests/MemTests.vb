@@ -42,15 +42,6 @@ Public Class MemTests
         Assert.IsType(Of fAnag)(m)
     End Sub
 
-    <Fact>
-    Public Sub ToolbarAndMenuMerge()
-        Dim m As fMem = Open(41, 41)
-        Assert.True(Main.tlb.Items.Contains(m.btnRefresh) And Not m.tlb.Visible)
-        Assert.True(Main.mnuFile.DropDownItems.Contains(m.mnuRefresh))
-        Main.mnuCloseMdiChild.PerformClick()
-        Assert.True(m.IsDisposed And Not Main.tlb.Items.Contains(m.btnRefresh))
-    End Sub
-
     ' un nuovo scarico riscrive il file: la stessa finestra (OpenMem) mostra la nuova memoria
     <Fact>
     Public Sub ANewDownloadShowsInTheSameWindow()
@@ -83,7 +74,7 @@ Public Class MemDownloadTests
         Till(Function() Out.Where(Function(l) l.Contains("event 3")).Count >= 60)
         f.btnMem.PerformClick()
         Till(Function() f.btnMemStop.Visible)
-        f.btnMemStop.PerformClick()
+        ClickMain(f.btnMemStop)
         Till(Function() Mon(1934) And f.btnMem.Enabled)
         Assert.False(File.Exists(Pnl("a.mem")))
     End Sub

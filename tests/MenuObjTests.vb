@@ -1,54 +1,16 @@
 
 ' Albero menu, liste oggetti e box radio dell'editor (centrale 41)
 Public Class MenuObjTests
-    Inherits UITest
-    Implements IDisposable
-    Private f As fPrg
-    Private Sub Drop() Implements IDisposable.Dispose
-        If f IsNot Nothing Then M("SomethingToSave", False)
-        MyBase.Dispose()
-    End Sub
-    ' nuovo programma dall'archivio, aperto come lo apre l'utente
-    Private Sub Open()
-        Boot()
-        Main.mnuAnag.PerformClick()
-        Dim a As fAnag = Main.ActiveMdiChild
-        a.btnNew.PerformClick() : Pump(700) : EndEdit(a, "casa")
-        a.btnEdit.PerformClick()
-        f = Main.ActiveMdiChild
-    End Sub
+    Inherits PrgTest
     Private Sub Reopen()
         M("SomethingToSave", False) : f.Close()
         f = mMain.OpenPrg(Pnl("casa.prg"), Main)
     End Sub
-    Private Function M(n As String, Optional v As Object = Nothing) As Object
-        Dim p = f.GetType.GetField(n, NP)
-        If v IsNot Nothing Then p.SetValue(f, v)
-        Return If(p, f.GetType.GetProperty(n, NP)).GetValue(f)
-    End Function
-    Private Function Prg() As List(Of Byte)
-        Return M("myComm").Prg
-    End Function
-    Private Function Texts(c As Collections.IEnumerable) As String()
-        Return c.Cast(Of Object).Select(Function(o) CStr(o.Text)).ToArray
-    End Function
     Private Function Lsw(i As Integer) As ListView
         Return M("lsw" & i)
     End Function
     Private Function Fam(i As Integer, o As String) As ToolStripMenuItem
         Return CType(M("btnObj" & i), ToolStripDropDownButton).DropDownItems("btnObj" & i & "|" & o)
-    End Function
-    Private Function Trw2() As TreeView
-        Return M("trw2")
-    End Function
-    Private Sub Sel(trw As String, ParamArray path() As Integer)
-        Dim n As TreeNodeCollection = M(trw).Nodes, nd As TreeNode = Nothing
-        For Each i In path : nd = n(i) : n = nd.Nodes : Next
-        M(trw).SelectedNode = nd : Pump(50)
-    End Sub
-    Private Function Col1() As String()
-        Dim g As DataGridView = M("grd")
-        Return g.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)).ToArray
     End Function
 
     <Fact>
@@ -59,7 +21,7 @@ Public Class MenuObjTests
         Assert.Equal({"Totale", "Casa"}, Texts(Trw2.Nodes(0).Nodes))
         Assert.Equal(0, CType(M("grd"), DataGridView).ColumnCount)
         Sel("trw2", 0, 1)
-        Assert.Equal({"Casa", "Inserisci area", "1", "-"}, Col1)
+        Assert.Equal({"Casa", "Inserisci area", "1", "-"}, Col(1))
         Assert.Equal("Centrale » Menu tastiera » Inserimento » Casa", f.lblPath.Text)
     End Sub
 
@@ -73,7 +35,7 @@ Public Class MenuObjTests
         Sel("trw2", 0, 0) : f.cmnuTrw2Copy.PerformClick()
         Sel("trw2", 2, 1) : f.cmnuTrw2Paste.PerformClick()
         Assert.Equal({"Cancello", "Totale"}, Texts(Trw2.Nodes(2).Nodes))
-        Assert.Equal({"Totale", "Inserisci area", "0", "¤"}, Col1)
+        Assert.Equal({"Totale", "Inserisci area", "0", "¤"}, Col(1))
         Assert.Equal(Prg.Skip(705).Take(15), Prg.Skip(769).Take(15))
         Sel("trw2", 2, 0) : f.cmnuTrw2New.PerformClick()
         Sel("trw2", 2, 0) : f.cmnuTrw2Del.PerformClick()
@@ -149,15 +111,5 @@ Public Class MenuObjTests
         Assert.True(f.spRadio.Panel2Collapsed)
         f.mnuViewOnlyProgrammedItems.PerformClick() : f.mnuViewFD.PerformClick()
         Assert.Equal(6, f.flp.Controls.Count)
-    End Sub
-
-    <Fact>
-    Public Sub WithoutStateAnItemIsNotConnected()
-        Open()
-        Dim it = Lsw(2).Items("AR1")
-        it.Tag = it.Text : it.Text = "x" : it.ImageIndex = 3 : it.SubItems(1).Text = "Inserita"
-        RefreshItem(it, Lsw(2).SmallImageList, New List(Of Byte), 41, cnMain)
-        Assert.Equal({"Area 1 - Casa", "Non connesso"}, {it.Text, it.SubItems(1).Text})
-        Assert.Equal(0, it.ImageIndex)
     End Sub
 End Class

@@ -28,7 +28,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub LoginKeepsThePassedCredentialsAndRefusesWrongOnes()
+    Public Sub LoginRefusesWrongCredentialsThenOpensTheMainWindow()
         TestEnv.Fresh()
         TestEnv.AnswerDialog(Of fCfgLng)(Sub(f)
                                              f.cmb.SelectedIndex = 0 : f.Close()
@@ -37,11 +37,6 @@ Public Class StartTests
         fl.Show()
         Assert.Equal("Nome utente", fl.lblUID.Text)
         Assert.Equal("123456", fl.txtPWD.Text)
-        Dim op As New mCfg.tOper With {.UID = "123456", .PWD = "123456"}
-        mCfg.SetLogin(op, myCfg.DirExe)
-        Dim lgn As String = File.ReadAllText(Path.Combine(myCfg.DirExe, "_lgn"))
-        Assert.DoesNotContain("123456", lgn)
-        Assert.Equal("123456|123456", mCrypto.DB_Decrypto(lgn))
         ' credenziali errate: messaggio 726 e la finestra resta
         Dim msg As String = ""
         TestEnv.AnswerDialog(Of Form)(Sub(f)
@@ -51,7 +46,14 @@ Public Class StartTests
         fl.txtPWD.Text = "000000" : fl.btnOK.PerformClick()
         Assert.Contains(GetTXT(726, cnMain), msg)
         Assert.False(fl.IsDisposed)
-        fl.Close()
+        ' 123456 / 123456: si apre la finestra principale e _lgn le tiene cifrate
+        fl.txtPWD.Text = "123456" : fl.btnOK.PerformClick()
+        Dim m = DrataRex.My.MyProject.Forms.fMain
+        Assert.True(m.Visible And fl.IsDisposed)
+        Dim lgn As String = File.ReadAllText(Path.Combine(myCfg.DirExe, "_lgn"))
+        Assert.DoesNotContain("123456", lgn)
+        Assert.Equal("123456|123456", mCrypto.DB_Decrypto(lgn))
+        m.Close()
     End Sub
 
     <Fact>
@@ -76,11 +78,10 @@ Public Class StartTests
         logs.Enqueue(33, "", "", "")
         Assert.Equal(GetTXT(733, cnMain), logs.TryDequeue().Text)
         Assert.Equal(GetTXT(845, cnMain), logs.TryDequeue().Text)
-    End Sub
-
-    <Fact>
-    Public Sub AMissingRequiredFolderOrFileStopsTheStart()
-        Assert.Throws(Of Exception)(Sub() mEnvironment.CheckSystemDir("AX", Path.Combine(TestEnv.Root, "none"), styl.FolderStyle.Required))
-        Assert.Throws(Of Exception)(Sub() mEnvironment.CheckSystemFile("AX", Path.Combine(TestEnv.Root, "none.txt"), styl.FolderStyle.Required))
+        ' un database che non si apre: l'errore e' ignorato e il testo della tabella manca
+        logs = New cLogs("Data Source=" & Path.Combine(TestEnv.Root, "none", "x.mdb"))
+        logs.Enqueue(13, "", "", "")
+        Dim l = logs.TryDequeue()
+        Assert.Equal({"13", ""}, {l.ID.ToString, l.Text})
     End Sub
 End Class

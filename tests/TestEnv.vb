@@ -56,3 +56,52 @@ Module TestEnv
         Return f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
     End Function
 End Module
+
+' Finestra del programma (fPrg) e i suoi membri privati, per EditorTests, MenuObjTests e i test del collegamento
+Public MustInherit Class PrgTest
+    Inherits UITest
+    Protected f As fPrg
+    ' le modifiche lasciate da un test si perdono: la chiusura di fMain non chiede nulla
+    Public Overrides Sub Dispose()
+        If f IsNot Nothing AndAlso Not f.IsDisposed Then M("SomethingToSave", False)
+        MyBase.Dispose()
+    End Sub
+    ' programma con i nomi (tests/casa.prg) nell'archivio, aperto dall'archivio; before dopo il primo avvio
+    Protected Sub Open(Optional before As Action = Nothing)
+        Boot() : before?.Invoke()
+        File.Copy(Named, Pnl("casa.prg"))
+        Main.mnuAnag.PerformClick()
+        Dim a As fAnag = Main.ActiveMdiChild
+        a.lsw.Items("casa.prg").Selected = True : a.btnEdit.PerformClick()
+        f = Main.ActiveMdiChild
+    End Sub
+    Protected Function Named() As String
+        Return Path.Combine(TestEnv.Root, "..", "..", "tests", "casa.prg")
+    End Function
+    Protected Function M(n As String, Optional v As Object = Nothing) As Object
+        Dim t = GetType(fPrg)
+        If v IsNot Nothing Then t.GetField(n, NP).SetValue(f, v)
+        Return If(t.GetProperty(n, NP)?.GetValue(f), t.GetField(n, NP).GetValue(f))
+    End Function
+    Protected Function Prg() As List(Of Byte)
+        Return M("myComm").Prg
+    End Function
+    Protected Function Grd() As DataGridView
+        Return M("grd")
+    End Function
+    Protected Function Trw2() As TreeView
+        Return M("trw2")
+    End Function
+    Protected Sub Sel(trw As String, ParamArray path() As Integer)
+        Dim n As TreeNodeCollection = M(trw).Nodes, nd As TreeNode = Nothing
+        For Each i In path : nd = n(i) : n = nd.Nodes : Next
+        M(trw).SelectedNode = nd : Pump(50)
+    End Sub
+    ' testi della colonna c della griglia
+    Protected Function Col(c As Integer) As String()
+        Return Grd.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(c).Value & "")).ToArray
+    End Function
+    Protected Function Texts(c As Collections.IEnumerable) As String()
+        Return c.Cast(Of Object).Select(Function(o) CStr(o.Text)).ToArray
+    End Function
+End Class
