@@ -35,11 +35,6 @@ Public Class FwTests
     Private Sub Go(f As fFW, Optional com As Integer = 91)
         f.txtFile.Text = Bin : f.txtCOM.Text = com : f.btnStart.PerformClick()
     End Sub
-    Private Sub Till(c As Func(Of Boolean))
-        Dim t = Now.AddSeconds(20)
-        While Not c() And Now < t : Application.DoEvents() : End While
-        Assert.True(c())
-    End Sub
     Private Function Shows(f As fFW, id As Integer, Optional s As String = "") As Boolean
         Return f.txtMon.Text.Contains(GetTXT(id, cnMain) & s)
     End Function
@@ -90,26 +85,18 @@ Public Class FwTests
         Assert.Equal(File.ReadAllBytes(Bin), File.ReadAllBytes(Got))
     End Sub
 
+    ' Stop ferma l'invio; chiudere durante l'invio lo ferma prima di chiudere
     <Fact>
-    Public Sub StopInterruptsTheTransfer()
-        Fw(300, Sub(f)
-            Go(f)
-            Till(Function() Shows(f, 2389))
-            f.btnStop.PerformClick()
-            Done(f)
-            Assert.True(Shows(f, 2388) And Not Shows(f, 2387))
-        End Sub)
-        Assert.False(File.Exists(Got))
-    End Sub
-
-    <Fact>
-    Public Sub ClosingWhileRunningStopsFirst()
-        Fw(300, Sub(f)
-            Go(f)
-            Till(Function() Shows(f, 2389))
-            f.Close()
-            Assert.False(f.BGW.IsBusy)
-        End Sub)
+    Public Sub StopOrCloseInterruptsTheTransfer()
+        For Each close In {False, True}
+            Fw(300, Sub(f)
+                Go(f)
+                Till(Function() Shows(f, 2389))
+                If close Then f.Close() Else f.btnStop.PerformClick() : Done(f)
+                Assert.True(Shows(f, 2388) And Not Shows(f, 2387) And Not f.BGW.IsBusy)
+            End Sub)
+            Assert.False(File.Exists(Got))
+        Next
     End Sub
 
     <Fact>

@@ -42,11 +42,6 @@ Public Class LinkTest
         s.txtCOM.Text = com : s.btnComStart.PerformClick()
         Till(Function() Mon(GetLogIdText(eLogId.Shift) & " " & GetTXT(652, cnMain)) And f.mnuRec.Enabled Or Not (Comm.IsRunning Or f.BGW.IsBusy))
     End Sub
-    Protected Sub Till(c As Func(Of Boolean), Optional s As Integer = 20)
-        Dim t = Now.AddSeconds(s)
-        While Not c() And Now < t : Application.DoEvents() : Threading.Thread.Sleep(10) : End While
-        Assert.True(c())
-    End Sub
     ' il monitor contiene x (testo, o id del testo)
     Protected Function Mon(x As Object) As Boolean
         Return f.RTB.Text.Contains(If(TypeOf x Is Integer, GetTXT(x, cnMain), x))

@@ -41,6 +41,12 @@ Public MustInherit Class UITest
             For Each t In f.Controls.OfType(Of TextBox)() : t.Text = txt : Next
         End Sub, Function(f) f.Modal And f.DialogResult = 0)
     End Sub
+    ' fino a c vera (al piu' s secondi), con il ciclo dei messaggi
+    Protected Sub Till(c As Func(Of Boolean), Optional s As Integer = 20)
+        Dim t = Now.AddSeconds(s)
+        While Not c() And Now < t : Application.DoEvents() : Threading.Thread.Sleep(10) : End While
+        Assert.True(c())
+    End Sub
     Protected Sub Pump(ms As Integer)
         Dim t = Now.AddMilliseconds(ms)
         While Now < t : Application.DoEvents() : End While
