@@ -92,7 +92,7 @@ Public Class LinkTests
     Public Sub ReceiveTheProgram()
         Open(Sub(b) Text.Encoding.ASCII.GetBytes("Magazzino").CopyTo(b, 2)) : Start()
         f.btnDownload.PerformClick()
-        Till(Function() Mon(763) And CType(M("grd"), DataGridView).Rows(0).Cells(1).Value = "Magazzino")
+        Till(Function() Mon(763) And Grd.Rows(0).Cells(1).Value = "Magazzino")
         Assert.True(Mon(GetTXT(757, cnMain) & " 4/4"))
         Assert.Equal(File.ReadAllBytes("in.prg").Skip(2), File.ReadAllBytes(Pnl("a.prg")).Skip(2))
     End Sub

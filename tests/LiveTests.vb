@@ -24,7 +24,7 @@ Public Class LiveTests
         Return Application.OpenForms.OfType(Of fPrgCmd).Single
     End Function
     Private Function Cell(c As Integer) As DataGridViewCell
-        Return CType(M("grd"), DataGridView).Rows(0).Cells(c)
+        Return Grd.Rows(0).Cells(c)
     End Function
     ' scrive s nel programma da p; vero quando la centrale (panel.prg) lo ha
     Private Function Got(p As Integer, s As String) As Boolean
@@ -105,7 +105,7 @@ Public Class LiveTests
              End Sub)
         Start()
         Assert.Equal(23, Comm.Prg(1))
-        CType(M("grd"), DataGridView).CurrentCell = Cell(1)
+        Grd.CurrentCell = Cell(1)
         Go(f.cmnuGrdRec)
         Till(Function() Cell(1).Value = "Casa")
         Got(2, "Zeta") : Go(f.cmnuGrdSend)
@@ -138,7 +138,7 @@ Public Class LiveTests
     Public Sub AudioSentMissingReceived()
         Open() : Start()
         Sel("trw1", 0, 3)
-        CType(M("grd"), DataGridView).CurrentCell = Cell(4)
+        Grd.CurrentCell = Cell(4)
         Go(f.cmnuGrdSend)
         Till(Function() Mon("VM1.wav " & GetTXT(3100, cnMain)))
         Dim d = GetAudioDir(Pnl("a.prg")), w(1500) As Byte

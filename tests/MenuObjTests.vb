@@ -19,7 +19,7 @@ Public Class MenuObjTests
         Sel("trw1", 0, 4)
         Assert.Equal({"Inserimento", "Disinserisci", "Uscite", "Servizio"}, Texts(Trw2.Nodes))
         Assert.Equal({"Totale", "Casa"}, Texts(Trw2.Nodes(0).Nodes))
-        Assert.Equal(0, CType(M("grd"), DataGridView).ColumnCount)
+        Assert.Equal(0, Grd.ColumnCount)
         Sel("trw2", 0, 1)
         Assert.Equal({"Casa", "Inserisci area", "1", "-"}, Col(1))
         Assert.Equal("Centrale » Menu tastiera » Inserimento » Casa", f.lblPath.Text)
