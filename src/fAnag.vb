@@ -152,7 +152,7 @@ Public Class fAnag
             'e duplicato in lista (LSW)
             File.Copy(s, des)
             li = LSW_LoadFile(des, "", lsw)
-            li.Selected = True
+            If Not IsNothing(li) Then li.Selected = True
             li_.selected = False
         Next
 
@@ -258,6 +258,7 @@ Public Class fAnag
         If File.Exists(newfile) Then
             Dim li As ListViewItem
             li = LSW_LoadFile(newfile, num.ToString, lsw)
+            If IsNothing(li) Then Exit Sub
 
             'facciamo selezionare all'utente questo nuovo file
             LSW_SelectOneItem(li)
@@ -320,6 +321,8 @@ Public Class fAnag
                     'possono esserci 2 errori: 
                     '1.lo prg è usato da qualcun altro, 2.il nome non è valido, 3.il file è usato da foxtran
                     'non diciamo nulla all'utente
+                    'il programma non rinominato tiene la sua memoria
+                    If File.Exists(s) Then Exit Sub
                 End Try
 
                 'seconda ipotesi: rinominiamo la memoria se c'è

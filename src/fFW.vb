@@ -209,6 +209,7 @@ Public Class fFW
     Private Sub Panel1_Paint(sender As Object, e As PaintEventArgs) Handles Panel1.Paint
         Dim myPenOR As System.Drawing.Pen = New System.Drawing.Pen(System.Drawing.Color.OrangeRed, 1)
         e.Graphics.DrawLine(myPenOR, 0, Panel1.Height - 1, Panel1.Width, Panel1.Height - 1)
+        myPenOR.Dispose()
 
     End Sub
 

@@ -31,7 +31,8 @@ Partial Public Class fPrg
                 System.IO.File.WriteAllBytes(f, myComm.Memory.ToArray)
                 mMain.OpenFile(myCpy, f, fMain, Me.Text, myPrgFile)
             Catch ex As Exception
-
+                ' the monitor tells that the dump was not written
+                RTB_WriteLog(ex.Message)
             End Try
         End If
     End Sub
@@ -87,7 +88,7 @@ Partial Public Class fPrg
         RTB.SuspendLayout()
         RTB.SelectionStart = RTB.TextLength
         RTB.AppendText(s) 'add new line
-        If IsNothing(bc) = False And IsNothing(fc) = False Then
+        If bc.IsEmpty = False And fc.IsEmpty = False Then
             ' The appended text ends with a space, hence the extra 1 to colour exactly sLog.
             RTB.SelectionStart = RTB.TextLength - sLog.Length - 1
             RTB.SelectionLength = sLog.Length
@@ -180,19 +181,23 @@ Partial Public Class fPrg
         Dim ixp As Integer = GetParameter(grd.Rows(R).Cells(C).Tag, "ixp:")
         Dim cmd As New OleDb.OleDbCommand("SELECT * FROM STRUCT WHERE id=" & id.ToString, myCN)
         Dim myReader As OleDbDataReader = cmd.ExecuteReader
-        If myReader.HasRows Then
-            myReader.Read()
-            If IsDBNull(myReader("idh")) = False Then idh = myReader("idh")
-            ' If nb or mb is zero, the value goes through the tblcalc table; otherwise it is
-            ' written directly using ix and ixp.
-            If myReader.Item("nb") = 0 Or myReader.Item("mb") = 0 Then
-                If IsDBNull(myReader("tblcalc")) = False Then Prg_SetValueCalc(Val(txtAUX.Tag), ix, myReader("tblcalc"), myCN, myComm.Prg)
-            Else
-                Prg_SetValue(txtAUX.Tag, ix, ixp, myReader, myCN, myComm.Prg)
+        Try
+            If myReader.HasRows Then
+                myReader.Read()
+                If IsDBNull(myReader("idh")) = False Then idh = myReader("idh")
+                ' If nb or mb is zero, the value goes through the tblcalc table; otherwise it is
+                ' written directly using ix and ixp.
+                If myReader.Item("nb") = 0 Or myReader.Item("mb") = 0 Then
+                    If IsDBNull(myReader("tblcalc")) = False Then Prg_SetValueCalc(Val(txtAUX.Tag), ix, myReader("tblcalc"), myCN, myComm.Prg)
+                Else
+                    Prg_SetValue(txtAUX.Tag, ix, ixp, myReader, myCN, myComm.Prg)
+                End If
             End If
-        End If
-        myReader.Close()
-        cmd.Dispose()
+        Finally
+            ' closed also when a value can't be written, so the connection stays free
+            myReader.Close()
+            cmd.Dispose()
+        End Try
 
         ' type is read again because it was overwritten with tbl above; the multi-cell block below
         ' compares cells against this type.

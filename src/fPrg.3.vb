@@ -30,6 +30,8 @@ Partial Public Class fPrg
             bColor.forecolor = System.Drawing.ColorTranslator.FromHtml(rs("forecolor"))
             aColors.Add(bColor)
         Loop
+        rs.Close()
+        cmd.Dispose()
     End Sub
 
     ''' <summary>

@@ -83,6 +83,11 @@ Partial Public Class fPrg
     Private Sub ShowRadioDevices()
         ' Hidden while it is rebuilt so the panel does not redraw for each radio box.
         flp.Visible = False
+        ' The old boxes are disposed with their toolbars, labels and the toolbars' own fonts.
+        For Each c As Control In flp.Controls.Cast(Of Control).ToList
+            Dim fnt As Font = c.Controls("tlb_" & c.Name).Font
+            c.Dispose() : fnt.Dispose()
+        Next
         flp.Controls.Clear()
 
         Dim ee As Boolean = False
@@ -115,8 +120,9 @@ Partial Public Class fPrg
         End If
         ' The reader must be closed before the same command runs again for family 65.
         rec.Close()
-        ' The same command is reused with a new idH value.
+        ' The same command is reused with a new idH value; family 65 decides its own filtering.
         cmd.Parameters(0).Value = "[cdir " & mEnvironment.GetObj(65) & " txt]"
+        show = myCfgPrg.cdir_all = 0
         rec = cmd.ExecuteReader
         If rec.HasRows Then
             rec.Read()
@@ -289,8 +295,8 @@ Partial Public Class fPrg
                 Exit For
             End If
         Next
-        ' Ports outside 0 to 65327 fall back to 80.
-        If port < 0 Or port > 65327 Then port = 80
+        ' Ports outside 0 to 65535 fall back to 80.
+        If port < 0 Or port > 65535 Then port = 80
 
         Dim addr As IPAddress = Nothing
         If IPAddress.TryParse(sIP, addr) Then
@@ -341,7 +347,7 @@ Partial Public Class fPrg
                 sender.checked = False
             Else
                 Dim ix As Integer = -1
-                If Not IsNothing(aBTN) Then ix = aBTN.Length
+                If Not IsNothing(aBTN) Then ix = aBTN.Length - 1
                 ix = ix + 1
                 ReDim Preserve aBTN(ix)
                 aBTN(ix) = New ToolStripDropDownButton
@@ -360,7 +366,7 @@ Partial Public Class fPrg
 
                     tlb.Items.Add(aBTN(ix))
                     Dim ci As Integer = -1
-                    If Not IsNothing(aCMD) Then ci = aCMD.Length
+                    If Not IsNothing(aCMD) Then ci = aCMD.Length - 1
                     ' A separator keeps this family's commands apart from those already in the
                     ' context menu.
                     If cmnu.Items.Count > 0 Then

@@ -203,7 +203,7 @@ Partial Public Class fPrg
         g.Tag = dView.ToString
 
         ' Starts on the first value cell rather than the label column.
-        If g.Columns.Count > 0 Then g.CurrentCell = g.Item(1, 0)
+        If g.Columns.Count > 1 Then g.CurrentCell = g.Item(1, 0)
         g.Visible = g.Columns.Count > 0
         g.ResumeLayout()
         Cursor = DefaultCursor
@@ -219,13 +219,14 @@ Partial Public Class fPrg
 
         t = grd.Rows(r).Cells(c).Tag
 
-        ' After the cell at (r, c) changes, every type 5 cell to its right in the same row is
-        ' re-formatted with the edited cell's tag.
+        ' After the cell at (r, c) changes, the type 5 cells to its right in the same row whose
+        ' offset points back to column c are re-formatted with the edited cell's tag.
         For i = c + 1 To grd.Columns.Count - 1
             myCellValue = GetParameter(grd.Rows(r).Cells(i).Tag, "type:")
             If Val(myCellValue) = 5 Then
                 myCellValue = CInt(GetParameter(grd.Rows(r).Cells(i).Tag, "type2:"))
                 If myCellValue = 0 Then myCellValue = 1
+                If i - myCellValue <> c Then Continue For
                 id = GetParameter(grd.Rows(r).Cells(i).Tag, "id:")
                 Dim cm As New OleDb.OleDbCommand("SELECT * FROM struct WHERE id=" & CLng(id), myCN)
                 Dim rd As OleDb.OleDbDataReader = cm.ExecuteReader
@@ -384,8 +385,10 @@ Partial Public Class fPrg
             If Not IsDBNull(tmpRd.Item("tblcalc2")) Then
                 If tmpRd.Item("tblcalc2") > 1 Then
                     If CheckCalcValue(ix, tmpRd.Item("tblcalc2"), cn, buf) Then
-                        ' The row colour is only ever set to grey here, never reset.
                         grd.Rows(r).DefaultCellStyle.ForeColor = SystemColors.GrayText
+                    Else
+                        ' The row takes the grid's text colour again.
+                        grd.Rows(r).DefaultCellStyle.ForeColor = Color.Empty
                     End If
                 End If
             End If

@@ -43,7 +43,7 @@ Partial Public Class fPrg
             End If
 
             If Not IsNothing(n.Parent) Then
-                n.ForeColor = n.ForeColor
+                n.ForeColor = n.Parent.ForeColor
             End If
 
             ' An adv row always ends up in AdvColor, whatever the calculation above decided.
@@ -368,7 +368,7 @@ Partial Public Class fPrg
         myComm.TestMode = myCfg.TestMode
 
         'wireless
-        mnuViewFD.Tag = GetFieldValue("SELECT count(id) as tot FROM pnl_obj WHERE (obj='" & GetObj(6501) & "') OR (obj='" & GetObj(6601) & "') AND (pnl=" & myComm.Prg(0).ToString & ")", "tot", cnMain)
+        mnuViewFD.Tag = GetFieldValue("SELECT count(id) as tot FROM pnl_obj WHERE ((obj='" & GetObj(6501) & "') OR (obj='" & GetObj(6601) & "')) AND (pnl=" & myComm.Prg(0).ToString & ")", "tot", cnMain)
         mnuViewFD.Visible = Val(mnuViewFD.Tag) > 0
         spRadio.Panel2Collapsed = (myCfgPrg.cdir_fd = 0 Or Val(mnuViewFD.Tag) = 0)
 
@@ -391,10 +391,12 @@ Partial Public Class fPrg
             If (lg <> sz) Then
                 'programmazioni nel prg
                 'rimuovo le programmazioni se il file ha più comandi aggiunti
-                myComm.Prg.RemoveRange(sz, myComm.Prg.Count - sz)
+                If (lg > sz) Then myComm.Prg.RemoveRange(sz, myComm.Prg.Count - sz)
 
                 'copio le programmazioni se il file ne ha meno
                 If (lg < sz) Then
+                    ' the file is first grown to sz with zero bytes
+                    myComm.Prg.AddRange(New Byte(CInt(sz - lg) - 1) {})
                     Dim c As Integer = 6051
                     'inizio address programmazioni in R3
                     Dim startR3 As Long = Val(GetFieldValue("SELECT sb_2 FROM pnl_obj WHERE pnl=" & myComm.Prg(0).ToString & " AND obj='" & GetObj(8) & "'", "sb_2", cnMain))
@@ -523,8 +525,9 @@ Partial Public Class fPrg
 
             'deselect all menu
             For i As Integer = 0 To btn.DropDownItems.Count - 1
-                mnu = btn.DropDownItems(0)
-                mnu.Checked = False
+                ' the designer's separator is no menu item
+                mnu = TryCast(btn.DropDownItems(i), ToolStripMenuItem)
+                If Not IsNothing(mnu) Then mnu.Checked = False
             Next i
 
             'selct btn

@@ -36,6 +36,7 @@ Partial Public Class fPrg
             If Val(ix) < 5 Then
                 grd.Rows.Clear()
                 grd.Columns.Clear()
+                trw2.ResumeLayout()
                 Cursor = Cursors.Default
                 Exit Sub
             End If
@@ -105,7 +106,7 @@ Partial Public Class fPrg
         ' The current cell is filled with the highlight colour because the default selection
         ' painting no longer runs.
         If grd.CurrentCell.RowIndex = e.RowIndex And grd.CurrentCell.ColumnIndex = e.ColumnIndex Then
-            br = New SolidBrush(SystemColors.Highlight)
+            br.Dispose() : br = New SolidBrush(SystemColors.Highlight)
         End If
 
         e.Graphics.FillRectangle(br, rect)

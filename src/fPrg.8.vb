@@ -280,6 +280,8 @@ Partial Public Class fPrg
                             IO.File.WriteAllBytes(myPrgFile, myComm.Prg.ToArray)
                             RefreshNode()
                         Catch ex As Exception
+                            ' the monitor tells that the program was not saved
+                            log.Text = ex.Message
                         End Try
                     Case mConst.eLogId.DOWNLOADAUDIO
                         Try
@@ -297,7 +299,12 @@ Partial Public Class fPrg
                             IO.File.WriteAllBytes(f, myComm.Audio.ToArray)
                             myComm.Audio.Clear()
                             Process.Start(IO.Path.GetDirectoryName(f))
+                        Catch ex As System.ComponentModel.Win32Exception
+                            ' no program opens the folder: the audio is already saved
                         Catch ex As Exception
+                            ' not saved: the monitor tells it, and the next audio starts empty
+                            myComm.Audio.Clear()
+                            log.Text = ex.Message
                         End Try
                     ' The memory view is opened before the Memory buffer is cleared.
                     Case mConst.eLogId.COMPLETED

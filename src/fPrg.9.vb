@@ -118,9 +118,8 @@ Partial Public Class fPrg
                     For Each lsitm As Object In lsw.SelectedItems
                         If lsitm.imageindex <> 0 Then
                             P = Val(Mid(lsitm.name, mGrp.Length + 1)) - 1
-                            ' Every item sets a bit in Pos(0) by its number modulo 8; the other
-                            ' bytes only set the length.
-                            Pos(0) = (Pos(0) Or 2 ^ (P Mod 8))
+                            ' Each item sets its bit in byte P \ 8, as in the byte order below.
+                            Pos(P \ 8) = (Pos(P \ 8) Or 2 ^ (P Mod 8))
                         End If
                     Next
 

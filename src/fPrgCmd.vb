@@ -169,7 +169,8 @@ Public Class fPrgCmd
 
     End Sub
 
-    Private Sub btnNext_Click(sender As Object, e As EventArgs) Handles lsw.DoubleClick, btnNext.Click, lsw.ItemActivate
+    Private Sub btnNext_Click(sender As Object, e As EventArgs) Handles btnNext.Click, lsw.ItemActivate
+        ' A double click on the list raises ItemActivate, so it runs this once.
         If lsw.SelectedItems.Count = 0 Then Exit Sub
 
         ' A non-numeric Tag gives 0, which matches no case, so nothing happens.
@@ -179,7 +180,8 @@ Public Class fPrgCmd
                 ShowCommand(myCmd)
             Case 128, 129, 133
                 myCaller.SetCommand(myCmd, Nothing, lsw.SelectedItems(0).Text)
-                Me.Close()
+                ' closed after the list's own mouse handling, which still reads it
+                BeginInvoke(New MethodInvoker(AddressOf Close))
                 Exit Sub
         End Select
     End Sub

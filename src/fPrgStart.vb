@@ -36,8 +36,11 @@ Public Class fPrgStart
     End Sub
 
     Private Sub CallStart(sender As Object, e As EventArgs) Handles btnComStart.Click
-        ' Val reads only leading digits: "3" gives 3, but "COM3" gives 0, and that 0 is saved.
-        myCfgComm.COM = Val(txtCOM.Text)
+        ' The port's usual prefix is allowed: "3" and "COM3" give 3. Without a port above 0
+        ' nothing is saved or started.
+        Dim port As Integer = Val(Replace(txtCOM.Text, "COM", "", , , CompareMethod.Text))
+        If port <= 0 Then Exit Sub
+        myCfgComm.COM = port
         ' Saved before StartComm, so the configuration already holds the new port.
         Set_CfgComm(myCfg.DirSys, myCfgComm)
 

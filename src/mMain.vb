@@ -57,7 +57,7 @@ Module mMain
         ' The upgrade flag lives in the opt table of the system template, not in the main
         ' database. Any non-zero upg skips the whole alignment, and an empty opt table lets it
         ' run.
-        Dim rd As Data.OleDb.OleDbDataReader = cdUpg.ExecuteReader : If rd.HasRows Then rd.Read() : If rd(0) <> 0 Then Exit Sub
+        Dim rd As Data.OleDb.OleDbDataReader = cdUpg.ExecuteReader : If rd.HasRows Then rd.Read() : If rd(0) <> 0 Then rd.Close() : cdUpg.Dispose() : mEnvironment.EraseConnection(cnSys, False) : Exit Sub
         rd.Close() : cdUpg.Dispose()
 
         'solo al primo giro, 

@@ -48,6 +48,10 @@ Public Class ArchiveTests
         Assert.True(f.lsw.LabelEdit)
         EndEdit(f, "b")
         Assert.True(File.Exists(Pnl("b.prg")) And File.Exists(Pnl("b.mem")))
+        ' il programma che non si rinomina (c.prg e' una cartella) tiene la sua memoria
+        Directory.CreateDirectory(Pnl("c.prg"))
+        Key(f.lsw, Keys.F2) : EndEdit(f, "c")
+        Assert.True(File.Exists(Pnl("b.prg")) And File.Exists(Pnl("b.mem")))
     End Sub
 
     <Fact>

@@ -98,7 +98,8 @@ Public Class EditorTests
 
     <Fact>
     Public Sub EditOfSeveralCellsRulesAndRefreshTargets()
-        Open()
+        ' Messaggio come type 5 della Polarita' (3 colonne a sinistra): l'unita' non lo rifa'
+        Open(Sub() Sql41("UPDATE struct SET type=5, type2=3, idh=NULL, sb=514, nb=1, mb=255, offset=4 WHERE id=54"))
         Sel("trw1", 0, 1)
         ' 24h di tre zone dopo la domanda 728
         Grd.CurrentCell = Grd.Rows(0).Cells(4)
@@ -121,9 +122,10 @@ Public Class EditorTests
         Assert.Equal("Area 3 - Ufficio", Trw2.Nodes(2).Text)
         Assert.Equal(SystemColors.ControlText, Trw2.Nodes(2).ForeColor)
         Sel("trw1", 0, 3)
+        Dim m = Grd.Rows(0).Cells(4).Value
         Grd.CurrentCell = Grd.Rows(0).Cells(2) : Press(Keys.F2)
         e = Editor() : e.cmb.SelectedIndex = 1 : Ok(e)
-        Assert.Equal("5 min", Grd.Rows(0).Cells(3).Value)
+        Assert.Equal({"5 min", m}, {Grd.Rows(0).Cells(3).Value, Grd.Rows(0).Cells(4).Value})
     End Sub
 
     <Fact>
@@ -186,6 +188,31 @@ Public Class EditorTests
         Sel("trw1", 0, 3)
         Assert.Equal({"5 s", "2 min"}, Col(3))
         Assert.Equal(1024, File.ReadAllBytes(fn).Length)
+    End Sub
+
+    ' righe senza valori: la griglia ha solo la colonna delle etichette
+    <Fact>
+    Public Sub AGridWithOnlyTheLabelColumn()
+        Open(Sub() Sql41("UPDATE struct SET del=1 WHERE idp=50"))
+        Sel("trw1", 0, 3)
+        Assert.Equal({1, 2}, {Grd.ColumnCount, Grd.RowCount})
+    End Sub
+
+    ' centrale 34: il programma piu' corto si allunga a sz e le programmazioni da 6051 vanno in R3;
+    ' senza oggetti radio propri non ha la vista radio
+    <Fact>
+    Public Sub AShorterPanel34ProgramGetsItsProgrammingInR3()
+        Boot()
+        File.Copy(Path.Combine(myCfg.DirSys, "41.mdb"), Path.Combine(myCfg.DirSys, "34.mdb"))
+        X("INSERT INTO pnl (id,txt,sz) VALUES (34,'AX34',7000)", cnMain)
+        X("INSERT INTO pnl_obj (id,pnl,obj,sb_2) VALUES (3401,34,?,6500)", cnMain, GetObj(8))
+        Dim b(6399) As Byte, fn = Pnl("old.prg")
+        b(0) = 34 : For i = 0 To 255 : b(6051 + i) = i : Next
+        File.WriteAllBytes(fn, b)
+        OpenFile(fn)
+        Assert.Equal(7000, File.ReadAllBytes(fn).Length)
+        Assert.Equal(b.Skip(6051).Take(256), Prg.Skip(6500).Take(256))
+        Assert.True(f.spRadio.Panel2Collapsed And Not f.mnuViewFD.Available)
     End Sub
 
     <Fact>

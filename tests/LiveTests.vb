@@ -63,6 +63,22 @@ Public Class LiveTests
         Assert.Equal({"Disattiva", "Disinserita"}, {Sts(1, "US1"), Sts(2, "AR1")})
     End Sub
 
+    ' un comando degli utenti (per bit): l'utente 9 nel secondo byte (il comando 24 della centrale li accende da US)
+    <Fact>
+    Public Sub AUserCommandSetsTheBitOfEachUser()
+        Open(Sub(b)
+                 X("UPDATE pnl_obj SET maxi=9 WHERE pnl=41 AND obj='UT'", cnMain)
+                 X("INSERT INTO obj_cmd VALUES (9,'UT',1,24,'Prova')", cnMain)
+                 X("INSERT INTO pnl_cmd VALUES (9,41,'UT',9,1)", cnMain)
+             End Sub)
+        Start()
+        f.tbsMain.SelectedIndex = 1
+        CType(M("lsw2"), ListView).Items("UT9").Selected = True
+        Cmd(2, "UT1", "btnObj2|UT|24")
+        Till(Function() Sts(2, "AR1") = "Inserita")
+        Assert.Equal("Attiva", Sts(1, "US1"))
+    End Sub
+
     <Fact>
     Public Sub RadioBoxCommands()
         Open() : Start()
@@ -86,6 +102,14 @@ Public Class LiveTests
         c.lsw.Items(1).Selected = True : c.btnNext.PerformClick()
         c.cmb.SelectedIndex = 1 : c.btnOK.PerformClick()
         Till(Function() Mon("Telecomando acquisito Anna"))
+        ' doppio clic su un comando diretto (Walk test, di altre centrali): mandato una volta
+        Comm.Prg(0) = 50 : c = Dialog() : Comm.Prg(0) = 41
+        Dim lc As Control = GetType(ListView).GetField("item_control", NP).GetValue(c.lsw), p = c.lsw.Items(5).Bounds.Location + New Size(4, 4)
+        For Each w In {&H201, &H202, &H203, &H202}
+            GetType(Control).GetMethod("WndProc", NP).Invoke(lc, {Message.Create(lc.Handle, w, 1, p.Y << 16 Or p.X)})
+        Next
+        Till(Function() Heard("event 5 128") And c.IsDisposed) : Pump(1000)
+        Assert.Single(Out.Where(Function(l) l.Contains("event 5 128")))
         c = Dialog()
         GetType(Form).GetMethod("OnDeactivate", NP).Invoke(c, {EventArgs.Empty})
         Assert.True(c.IsDisposed)
@@ -145,9 +169,13 @@ Public Class LiveTests
         Call New Random().NextBytes(w) : File.WriteAllBytes(Path.Combine(d, "VM1.wav"), w)
         Go(f.cmnuGrdSend)
         Till(Function() File.Exists("audio-1-1.wav"))
-        Go(f.cmnuGrdRec)
-        Till(Function() File.Exists(Path.Combine(d, "VM1r.wav")))
-        Assert.Equal(w, File.ReadAllBytes(Path.Combine(d, "VM1r.wav")))
+        ' l'audio che non si scrive (al suo posto una cartella) e' detto nel monitor e non resta
+        Dim r = Path.Combine(d, "VM1r.wav")
+        Directory.CreateDirectory(r) : Go(f.cmnuGrdRec)
+        Till(Function() Mon(r))
+        Directory.Delete(r) : Go(f.cmnuGrdRec)
+        Till(Function() File.Exists(r))
+        Assert.Equal(w, File.ReadAllBytes(r))
     End Sub
 
     ' uno stato vinto da un altro non cambia: l'esclusione sotto l'allarme non aggiorna la zona

@@ -111,5 +111,9 @@ Public Class MenuObjTests
         Assert.True(f.spRadio.Panel2Collapsed)
         f.mnuViewOnlyProgrammedItems.PerformClick() : f.mnuViewFD.PerformClick()
         Assert.Equal(6, f.flp.Controls.Count)
+        ' attuatori senza filtro: i rilevatori restano filtrati
+        Sql41("UPDATE struct SET tblcalc2=NULL WHERE id=76")
+        f.mnuViewOnlyProgrammedItems.PerformClick()
+        Assert.Equal({"FAC|1", "FAC|2", "FAL|1", "FAL|2"}, f.flp.Controls.Cast(Of Panel).Select(Function(p) p.Name))
     End Sub
 End Class

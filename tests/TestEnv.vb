@@ -83,6 +83,13 @@ Public MustInherit Class PrgTest
         If v IsNot Nothing Then t.GetField(n, NP).SetValue(f, v)
         Return If(t.GetProperty(n, NP)?.GetValue(f), t.GetField(n, NP).GetValue(f))
     End Function
+    ' istruzione SQL sul database della centrale 41 (system/41.mdb)
+    Protected Sub Sql41(s As String)
+        Dim cn As Data.OleDb.OleDbConnection = Nothing
+        OpenConnection(Path.Combine(myCfg.DirSys, "41.mdb"), cn)
+        X(s, cn)
+        EraseConnection(cn, False)
+    End Sub
     Protected Function Prg() As List(Of Byte)
         Return M("myComm").Prg
     End Function
