@@ -95,7 +95,7 @@ Public Class ArchiveTests
         Assert.True(Main.tlb.Items.Contains(f.txtF1) And f.txtF1.Control.Width = 150)
         For Each w In {"casa", "", "garage"}
             f.txtF1.Text = w
-            GetType(Control).GetMethod("WndProc", NP).Invoke(f.txtF1.Control, {Message.Create(f.txtF1.Control.Handle, &H102, 13, 0)})
+            Wnd(f.txtF1.Control, &H102, 13, 0)
             Assert.Equal(If(w = "casa", 2, If(w = "", 3, 0)), f.lsw.Items.Count)
         Next
         Assert.Equal(GetTXT(3042, cnMain) & ": 0/3", f.sbCount.Text)

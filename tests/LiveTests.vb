@@ -106,7 +106,7 @@ Public Class LiveTests
         Comm.Prg(0) = 50 : c = Dialog() : Comm.Prg(0) = 41
         Dim lc As Control = GetType(ListView).GetField("item_control", NP).GetValue(c.lsw), p = c.lsw.Items(5).Bounds.Location + New Size(4, 4)
         For Each w In {&H201, &H202, &H203, &H202}
-            GetType(Control).GetMethod("WndProc", NP).Invoke(lc, {Message.Create(lc.Handle, w, 1, p.Y << 16 Or p.X)})
+            Wnd(lc, w, 1, p.Y << 16 Or p.X)
         Next
         Till(Function() Heard("event 5 128") And c.IsDisposed) : Pump(1000)
         Assert.Single(Out.Where(Function(l) l.Contains("event 5 128")))

@@ -27,9 +27,13 @@ Public MustInherit Class UITest
     Protected Sub Said(id As Integer)
         Assert.Equal(GetTXT(id, cnMain), TestEnv.MessageText(Shown))
     End Sub
+    ' il messaggio m come lo passa il ciclo dei messaggi al WndProc di c
+    Protected Sub Wnd(c As Control, m As Integer, w As Integer, l As Integer)
+        GetType(Control).GetMethod("WndProc", NP).Invoke(c, {Message.Create(c.Handle, m, w, l)})
+    End Sub
     ' un tasto e la fine della modifica del nome come li ricevono lista e ListView
     Protected Sub Key(c As Control, k As Keys)
-        GetType(Control).GetMethod("WndProc", NP).Invoke(c, {Message.Create(c.Handle, &H100, k, 0)})
+        Wnd(c, &H100, k, 0)
     End Sub
     Protected Sub EndEdit(f As fAnag, s As String)
         GetType(ListView).GetMethod("OnAfterLabelEdit", NP).Invoke(f.lsw, {New LabelEditEventArgs(f.lsw.SelectedItems(0).Index, s)})

@@ -22,12 +22,16 @@ Module TestEnv
             Directory.CreateDirectory(Path.GetDirectoryName(t)) : File.Copy(f, t)
         Next
         ' il modello della build puo' essere gia' stato allineato da un avvio del programma
-        Dim cn As Data.OleDb.OleDbConnection = Nothing
-        mEnvironment.OpenConnection(Path.Combine(sys, mMain.cDB_Sys), cn)
-        Call New Data.OleDb.OleDbCommand("UPDATE opt SET upg=0", cn).ExecuteNonQuery()
-        mEnvironment.EraseConnection(cn, False)
+        Sql(Path.Combine(sys, mMain.cDB_Sys), "UPDATE opt SET upg=0")
         Directory.CreateDirectory(Path.Combine(Root, "prog", "images", "small"))
         File.Delete(Path.Combine(mEnvironment.GetDirExe, "_lgn"))
+    End Sub
+    ' istruzione SQL sul database db, con una sua connessione
+    Sub Sql(ByVal db As String, ByVal s As String)
+        Dim cn As Data.OleDb.OleDbConnection = Nothing
+        mEnvironment.OpenConnection(db, cn)
+        X(s, cn)
+        mEnvironment.EraseConnection(cn, False)
     End Sub
     ''' <summary>
     ''' A first start on a fresh folder, answering the language dialog with lng.
@@ -85,10 +89,7 @@ Public MustInherit Class PrgTest
     End Function
     ' istruzione SQL sul database della centrale 41 (system/41.mdb)
     Protected Sub Sql41(s As String)
-        Dim cn As Data.OleDb.OleDbConnection = Nothing
-        OpenConnection(Path.Combine(myCfg.DirSys, "41.mdb"), cn)
-        X(s, cn)
-        EraseConnection(cn, False)
+        Sql(Path.Combine(myCfg.DirSys, "41.mdb"), s)
     End Sub
     Protected Function Prg() As List(Of Byte)
         Return M("myComm").Prg
