@@ -90,12 +90,10 @@ Public Class fAnag
                 ' The filter is a case-insensitive substring match on the file name, extension
                 ' included.
                 If Path.GetFileName(sFilePath).ToLower.Contains(filter.ToLower) Then
-                    Dim li As ListViewItem
-                    li = LSW_LoadFile(sFilePath, "", lsw)
+                    LSW_LoadFile(sFilePath, "", lsw)
                 End If
             Else
-                Dim li As ListViewItem
-                li = LSW_LoadFile(sFilePath, "", lsw)
+                LSW_LoadFile(sFilePath, "", lsw)
             End If
 
         Next
@@ -235,9 +233,9 @@ Public Class fAnag
         ' Example: Italian gives "41it.prg" in DirSys, falling back to "41.prg"; any other
         ' language looks for "41en.prg".
         Dim num As Integer = 41
-        Dim language As String = "it"
+        Dim language As String = LingueSW.ITA
 
-        If myCfg.SoftwareLanguage <> LingueSW.ITA Then language = "en"
+        If myCfg.SoftwareLanguage <> LingueSW.ITA Then language = LingueSW.ENG
 
         Dim s As String = Path.Combine(mEnvironment.myCfg.DirSys, num.ToString + language + ".prg")
 
@@ -309,12 +307,12 @@ Public Class fAnag
                     My.Computer.FileSystem.RenameFile(s, d)
 
                     'anche nella lista
-                    Dim mylsw As ListViewItem
+                    Dim li As ListViewItem
                     ' Items are looked up by key (the file name with extension); if none is found,
                     ' indexing throws and the Catch below absorbs it.
-                    mylsw = lsw.Items.Find(Path.GetFileName(s), True)(0)
-                    mylsw.Name = d
-                    mylsw.Text = e.Label
+                    li = lsw.Items.Find(Path.GetFileName(s), True)(0)
+                    li.Name = d
+                    li.Text = e.Label
 
 
                 Catch ex As Exception
@@ -337,10 +335,10 @@ Public Class fAnag
                         My.Computer.FileSystem.RenameFile(s, d)
 
                         'anche nella lista
-                        Dim mylsw As ListViewItem
-                        mylsw = lsw.Items.Find(Path.GetFileName(s), True)(0)
-                        mylsw.Name = d
-                        mylsw.Text = e.Label
+                        Dim li As ListViewItem
+                        li = lsw.Items.Find(Path.GetFileName(s), True)(0)
+                        li.Name = d
+                        li.Text = e.Label
 
                     Catch ex As Exception
                         'possono esserci 2 errori: 

@@ -20,7 +20,7 @@ Public Class fFW
 
     End Sub
 
-    Private Sub LSW_LoadItems()
+    Private Sub CMB_LoadItems()
         Dim sql As String = ""
         Dim cmd As OleDbCommand
         Dim rs As OleDbDataReader
@@ -67,15 +67,12 @@ Public Class fFW
     End Sub
 
     Private Sub fFW_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim p As Point
-
         GetAllTXT(Me, Nothing, cnMain)
 
         Me.Size = New Size(517 + 6, 465 + 6)
         ' Centres the form, e.g. a 1920-wide screen and a 523-wide form give x = (1920 - 523) \ 2
         ' = 698.
-        p = New Point((My.Computer.Screen.Bounds.Size.Width - Me.Width) \ 2, (My.Computer.Screen.Bounds.Height - Me.Height) \ 2)
-        Me.Location = p
+        Me.Location = New Point((My.Computer.Screen.Bounds.Size.Width - Me.Width) \ 2, (My.Computer.Screen.Bounds.Height - Me.Height) \ 2)
 
         SetFormLayout(Me, My.Forms.fMain, myCfgDrawing, 0)
 
@@ -88,7 +85,7 @@ Public Class fFW
         lblINFO.BackColor = FocusColor
         lblINFO.ForeColor = Color.White
 
-        LSW_LoadItems()
+        CMB_LoadItems()
         If cmb.Items.Count > 0 Then
             cmb.SelectedIndex = 0
         End If
@@ -112,7 +109,7 @@ Public Class fFW
             txtFile.Text = OFD.FileName
         End If
     End Sub
-    Private Sub btnComStart_Click(sender As Object, e As EventArgs) Handles btnStart.Click
+    Private Sub btnStart_Click(sender As Object, e As EventArgs) Handles btnStart.Click
 
         If Not (IO.File.Exists(txtFile.Text)) Then
             Return
@@ -124,7 +121,7 @@ Public Class fFW
         BGW.RunWorkerAsync()
 
     End Sub
-    Private Sub brnComStop_Click(sender As Object, e As EventArgs) Handles btnStop.Click
+    Private Sub btnStop_Click(sender As Object, e As EventArgs) Handles btnStop.Click
 
         myComm.StopComm(0, "", "")
 
@@ -161,7 +158,7 @@ Public Class fFW
 
 
             ' Polls the queues every 100 ms.
-            Threading.Thread.Sleep(50 * 2)
+            Threading.Thread.Sleep(100)
         End While
         ' Runs after IsRunning has gone false, so the input controls come back and Stop is
         ' disabled.
@@ -169,10 +166,10 @@ Public Class fFW
     End Sub
 
     Private Sub btnHW_Click(sender As Object, e As EventArgs) Handles btnHW.Click
-        Dim sFolder As String
-        sFolder = Path.Combine(Environment.SystemDirectory, "devmgmt.msc")
-        If (File.Exists(sFolder)) Then
-            System.Diagnostics.Process.Start(sFolder)
+        Dim sFile As String
+        sFile = Path.Combine(Environment.SystemDirectory, "devmgmt.msc")
+        If (File.Exists(sFile)) Then
+            System.Diagnostics.Process.Start(sFile)
         End If
 
     End Sub

@@ -80,13 +80,13 @@ Partial Public Class fLogin
         sender.SelectionStart = 0 : sender.SelectionLength = Len(sender.Text)
     End Sub
     Private Sub txtUID_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtUID.KeyPress
-        If e.KeyChar = CChar(ChrW(Keys.Enter)) Then Me.txtPWD.Focus()
+        If e.KeyChar = ChrW(Keys.Enter) Then Me.txtPWD.Focus()
     End Sub
     Private Sub txtPWD_GotFocus(sender As Object, e As EventArgs) Handles txtPWD.GotFocus
         sender.SelectionStart = 0 : sender.SelectionLength = Len(sender.Text)
     End Sub
     Private Sub txtPWD_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtPWD.KeyPress
-        If e.KeyChar = CChar(ChrW(Keys.Enter)) Then Me.btnOK.Focus()
+        If e.KeyChar = ChrW(Keys.Enter) Then Me.btnOK.Focus()
     End Sub
     Private Sub lblTaltavio_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lblTaltavio.LinkClicked
         Process.Start(My.Resources.TALTAVIO_WEBSITE)

@@ -69,7 +69,7 @@ Public Class fPrgCmd
     End Sub
     Private myCmd As Integer
     Private Sub fPrgCmd_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim n As Integer, lswItem As ListViewItem
+        Dim n As Integer
 
 
         Select Case myCaller.Prg(0)

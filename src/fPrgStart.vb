@@ -18,8 +18,7 @@ Public Class fPrgStart
 
         btnHW.Text = btnHW.Text.ToUpper
 
-        Dim myPt As New Point((My.Computer.Screen.Bounds.Size.Width - Me.Width) \ 2, (My.Computer.Screen.Bounds.Height - Me.Height) \ 2)
-        Me.Location = myPt
+        Me.Location = New Point((My.Computer.Screen.Bounds.Size.Width - Me.Width) \ 2, (My.Computer.Screen.Bounds.Height - Me.Height) \ 2)
 
         SetFormLayout(Me, fMain, myCfgDrawing, tChild.Idx_Ch0_fPrgStart)
 
