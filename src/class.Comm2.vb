@@ -405,7 +405,7 @@ Public Class cComm2
     ' Voci mConst.eLogId, con il testo di GetLogIdText; Waited solo in TestMode
     Private Sub LogId(id As eLogId, Optional note As String = "", <CallerMemberName> Optional fn As String = "")
         If Logs Is Nothing OrElse (id = eLogId.Waited And Not TestMode) Then Exit Sub
-        Dim l As cLogs.tLog3
+        Dim l As cLogs.tLog
         l.ID = id : l.Text = GetLogIdText(id) : l.Note = note : l.FunctionName = fn : l.RemoteEndPoint = sEP : l.DateTime = Now
         If id <> eLogId.COMMTEST And note.Length > 0 Then l.Text &= " " & note : l.Note = ""
         Logs.Items.Enqueue(l)

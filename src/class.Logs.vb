@@ -5,7 +5,7 @@ Imports System.Data.OleDb
 Imports System.Collections.Concurrent
 
 Public Class cLogs
-    Public Structure tLog3
+    Public Structure tLog
         Dim ID As Integer
         Dim Text As String
         Dim Note As String
@@ -19,7 +19,7 @@ Public Class cLogs
     ''' A ConcurrentQueue lets Enqueue and TryDequeue run on different threads; entries come out in
     ''' insertion order.
     ''' </summary>
-    Public Items As New ConcurrentQueue(Of tLog3) ' gestita FIFO
+    Public Items As New ConcurrentQueue(Of tLog) ' gestita FIFO
 
     Public Function GetLogText(id As Integer) As String
         Dim id_arc_tab As Integer = 0
@@ -94,7 +94,7 @@ Public Class cLogs
         If Not IsNothing(cn) And id_arc_tab > 0 Then ret = GetTXT(id_arc_tab, cn)
         Return ret
     End Function
-    Public Sub WriteLogOnConsole(log As tLog3)
+    Public Sub WriteLogOnConsole(log As tLog)
         ' log is a copy, so these defaults never reach the caller's value or the queued entry.
         If IsNothing(log.Text) Then log.Text = ""
         If IsNothing(log.Note) Then log.Note = ""
@@ -116,7 +116,7 @@ Public Class cLogs
         Console.ForegroundColor = ConsoleColor.White
     End Sub
     Public Sub Enqueue(id As Integer, Note As String, RemoteEndPoint As String, FunctionName As String, Optional AnagID As Long = 0)
-        Dim log As tLog3
+        Dim log As tLog
         If IsNothing(Note) Then Note = ""
         If IsNothing(RemoteEndPoint) Then RemoteEndPoint = ""
         If IsNothing(FunctionName) Then FunctionName = ""
@@ -146,8 +146,8 @@ Public Class cLogs
         End With
         Items.Enqueue(log)
     End Sub
-    Public Function TryDequeue() As tLog3
-        Dim log As tLog3
+    Public Function TryDequeue() As tLog
+        Dim log As tLog
         ' On an empty queue, log keeps its default value: ID 0, Nothing strings, DateTime
         ' Date.MinValue and AnagID 0.
         Items.TryDequeue(log)

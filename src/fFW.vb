@@ -129,7 +129,7 @@ Public Class fFW
 
     Private Sub BGW_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BGW.DoWork
 
-        Dim tLog As cLogs.tLog3
+        Dim tLog As cLogs.tLog
         Dim tEvent As cEvents.tEvent
 
         While Not (BGW.CancellationPending)

@@ -242,7 +242,7 @@ Partial Public Class fPrg
         Do While Not BGW.CancellationPending
             Do While myLogs.Items.Count > 0
                 doneObj = ""
-                Dim log As cLogs.tLog3 = myLogs.TryDequeue
+                Dim log As cLogs.tLog = myLogs.TryDequeue
                 Select Case log.ID
                     ' These IDs are marked so that their text is written in the colours of
                     ' aColors(1).
