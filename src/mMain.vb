@@ -67,99 +67,99 @@ Module mMain
         mOledb.LanguageImport(cfg, cn, True, False) : fPB.Show() : System.Windows.Forms.Application.DoEvents()
         '
         Dim dTbl As Data.DataTable = cnSys.GetOleDbSchemaTable(Data.OleDb.OleDbSchemaGuid.Tables, New Object(3) {})
-        Dim tList1 As New ArrayList
+        Dim sysTables As New ArrayList
         For i As Integer = 0 To dTbl.Rows.Count - 1
-            If dTbl.Rows(i).Item(3) = "TABLE" Then tList1.Add(dTbl.Rows(i).Item(2))
+            If dTbl.Rows(i).Item(3) = "TABLE" Then sysTables.Add(dTbl.Rows(i).Item(2))
         Next
         'tablette esistenti sul db principale
         Dim ddTbl As Data.DataTable = cn.GetOleDbSchemaTable(Data.OleDb.OleDbSchemaGuid.Tables, New Object(3) {})
-        Dim tList2 As ArrayList = New ArrayList()
+        Dim mainTables As ArrayList = New ArrayList()
         For i As Integer = 0 To ddTbl.Rows.Count - 1
-            If ddTbl.Rows(i).Item(3) = "TABLE" Then tList2.Add(ddTbl.Rows(i).Item(2))
+            If ddTbl.Rows(i).Item(3) = "TABLE" Then mainTables.Add(ddTbl.Rows(i).Item(2))
         Next
         'tabelle che non esistono
-        Dim tList3 As New ArrayList
+        Dim missingTables As New ArrayList
         ' These are template tables absent from the main database. opt is excluded because it
         ' holds the template's own flag. ArrayList.Contains compares the names exactly, so a table
         ' that differs only in letter case counts as missing.
-        For i As Integer = 0 To tList1.Count - 1
-            If tList1(i).ToString.ToLower <> "opt" Then
-                If tList2.Contains(tList1(i)) = False Then tList3.Add(tList1(i))
+        For i As Integer = 0 To sysTables.Count - 1
+            If sysTables(i).ToString.ToLower <> "opt" Then
+                If mainTables.Contains(sysTables(i)) = False Then missingTables.Add(sysTables(i))
             End If
         Next
         '
-        For i As Integer = 0 To tList2.Count - 1
-            fPB.Label2.Text = fPB.Label2.Tag + " " + tList2(i) : System.Windows.Forms.Application.DoEvents()
-            Select Case tList2(i).ToString.ToLower
+        For i As Integer = 0 To mainTables.Count - 1
+            fPB.Label2.Text = fPB.Label2.Tag + " " + mainTables(i) : System.Windows.Forms.Application.DoEvents()
+            Select Case mainTables(i).ToString.ToLower
                 Case "att"
                     'rimossa colonna 'p0' vcexec varchar -> bool
-                    ddTbl = cn.GetOleDbSchemaTable(Data.OleDb.OleDbSchemaGuid.Columns, New Object() {Nothing, Nothing, tList2(i), Nothing})
-                    Dim exists1 As Boolean = False
-                    For j As Integer = 0 To ddTbl.Rows.Count - 1 : If ddTbl.Rows(j).Item("COLUMN_NAME").ToString = "p0" Then exists1 = True
+                    ddTbl = cn.GetOleDbSchemaTable(Data.OleDb.OleDbSchemaGuid.Columns, New Object() {Nothing, Nothing, mainTables(i), Nothing})
+                    Dim existsP0 As Boolean = False
+                    For j As Integer = 0 To ddTbl.Rows.Count - 1 : If ddTbl.Rows(j).Item("COLUMN_NAME").ToString = "p0" Then existsP0 = True
                     Next
                     ' The test is only on p0. When it is missing, p0 to p7 are all added and set
                     ' to 0, so existing rows do not keep Null.
-                    If exists1 = False Then
+                    If existsP0 = False Then
                         Dim cmd As New Data.OleDb.OleDbCommand("", cn)
                         '
                         For p = 0 To 7
-                            cmd.CommandText = "ALTER TABLE " + tList2(i) + " ADD COLUMN p" + p.ToString + " SMALLINT UNSIGNED" : cmd.ExecuteNonQuery()
-                            cmd.CommandText = "UPDATE " + tList2(i) + " SET p" + p.ToString + "=0" : cmd.ExecuteNonQuery()
+                            cmd.CommandText = "ALTER TABLE " + mainTables(i) + " ADD COLUMN p" + p.ToString + " SMALLINT UNSIGNED" : cmd.ExecuteNonQuery()
+                            cmd.CommandText = "UPDATE " + mainTables(i) + " SET p" + p.ToString + "=0" : cmd.ExecuteNonQuery()
                         Next
                         '
                         cmd.Dispose()
                     End If
                     'allargo campo data
-                    Dim cd1 As New Data.OleDb.OleDbCommand("", cn)
-                    cd1.CommandText = "ALTER TABLE att ALTER COLUMN dt0 VARCHAR(255)" : cd1.ExecuteNonQuery()
+                    Dim cd As New Data.OleDb.OleDbCommand("", cn)
+                    cd.CommandText = "ALTER TABLE att ALTER COLUMN dt0 VARCHAR(255)" : cd.ExecuteNonQuery()
                 Case "rec"
                     'impostazioni quadro
-                    ddTbl = cn.GetOleDbSchemaTable(Data.OleDb.OleDbSchemaGuid.Columns, New Object() {Nothing, Nothing, tList2(i), Nothing})
-                    Dim exists2 As Boolean = False
-                    For j As Integer = 0 To ddTbl.Rows.Count - 1 : If ddTbl.Rows(j).Item("COLUMN_NAME").ToString = "status" Then exists2 = True
+                    ddTbl = cn.GetOleDbSchemaTable(Data.OleDb.OleDbSchemaGuid.Columns, New Object() {Nothing, Nothing, mainTables(i), Nothing})
+                    Dim existsStatus As Boolean = False
+                    For j As Integer = 0 To ddTbl.Rows.Count - 1 : If ddTbl.Rows(j).Item("COLUMN_NAME").ToString = "status" Then existsStatus = True
                     Next
-                    If exists2 = False Then
+                    If existsStatus = False Then
                         Dim cmd As New Data.OleDb.OleDbCommand("", cn)
-                        cmd.CommandText = "ALTER TABLE " + tList2(i) + " ADD COLUMN status SMALLINT UNSIGNED" : cmd.ExecuteNonQuery()
-                        cmd.CommandText = "UPDATE " + tList2(i) + " SET status=0" : cmd.ExecuteNonQuery() : cmd.Dispose()
+                        cmd.CommandText = "ALTER TABLE " + mainTables(i) + " ADD COLUMN status SMALLINT UNSIGNED" : cmd.ExecuteNonQuery()
+                        cmd.CommandText = "UPDATE " + mainTables(i) + " SET status=0" : cmd.ExecuteNonQuery() : cmd.Dispose()
                     End If
                     'allargo campo data
-                    Dim cd2 As New Data.OleDb.OleDbCommand("", cn)
-                    cd2.CommandText = "ALTER TABLE att ALTER COLUMN dt0 VARCHAR(255)" : cd2.ExecuteNonQuery()
+                    Dim cd As New Data.OleDb.OleDbCommand("", cn)
+                    cd.CommandText = "ALTER TABLE att ALTER COLUMN dt0 VARCHAR(255)" : cd.ExecuteNonQuery()
                 ' These tables hold user data and are left as they are.
                 Case "impianti", "rubrica", "txt", "opt"
                 Case "txtpad", "txt_all", "txt_all_copia"
-                    Dim cd As New Data.OleDb.OleDbCommand("DROP TABLE " + tList2(i).ToString, cn) : cd.ExecuteNonQuery() : cd.Dispose()
+                    Dim cd As New Data.OleDb.OleDbCommand("DROP TABLE " + mainTables(i).ToString, cn) : cd.ExecuteNonQuery() : cd.Dispose()
                 Case "eol", "mdm"
-                    Dim cd As New Data.OleDb.OleDbCommand("DELETE * FROM " + tList2(i) + " WHERE id>0", cn) : cd.ExecuteNonQuery()
+                    Dim cd As New Data.OleDb.OleDbCommand("DELETE * FROM " + mainTables(i) + " WHERE id>0", cn) : cd.ExecuteNonQuery()
                     ' The [path].table form reads the template database directly through Jet/ACE.
                     ' SELECT * needs the same column count and order in both tables. Rows with id
                     ' <= 0 are kept.
-                    cd.CommandText = "INSERT INTO " + tList2(i) + " SELECT * FROM [" + Path.Combine(cfg.DirSys, cDB_Sys) + "]." + tList2(i) : cd.ExecuteNonQuery() : cd.Dispose()
+                    cd.CommandText = "INSERT INTO " + mainTables(i) + " SELECT * FROM [" + Path.Combine(cfg.DirSys, cDB_Sys) + "]." + mainTables(i) : cd.ExecuteNonQuery() : cd.Dispose()
                 Case "img", "obj_sty"
                     'copio da archivio di sistema
                     Dim cd As New Data.OleDb.OleDbCommand("", cn)
-                    ddTbl = cn.GetOleDbSchemaTable(Data.OleDb.OleDbSchemaGuid.Columns, New Object() {Nothing, Nothing, tList2(i), Nothing})
+                    ddTbl = cn.GetOleDbSchemaTable(Data.OleDb.OleDbSchemaGuid.Columns, New Object() {Nothing, Nothing, mainTables(i), Nothing})
                     Dim existsCpy As Boolean = False
                     For j As Integer = 0 To ddTbl.Rows.Count - 1
                         If ddTbl.Rows(j).Item("COLUMN_NAME").ToString = "cpy" Then existsCpy = True
                     Next
                     If existsCpy = False Then
-                        cd.CommandText = "ALTER TABLE " + tList2(i) + " ADD COLUMN cpy VARCHAR(255)" : cd.ExecuteNonQuery()
+                        cd.CommandText = "ALTER TABLE " + mainTables(i) + " ADD COLUMN cpy VARCHAR(255)" : cd.ExecuteNonQuery()
                     End If
                     ' For VMR and VNT the table is left empty. Other cpy values get the template
                     ' rows above id 0. The cpy column is added first so both tables have the same
                     ' columns for SELECT *.
                     Select Case cpy
                         Case "VMR", "VNT"
-                            cd.CommandText = "DELETE * FROM " + tList2(i) + "" : cd.ExecuteNonQuery()
+                            cd.CommandText = "DELETE * FROM " + mainTables(i) : cd.ExecuteNonQuery()
                         Case Else
-                            cd.CommandText = "DELETE * FROM " + tList2(i) + " WHERE id>0" : cd.ExecuteNonQuery()
-                            cd.CommandText = "INSERT INTO " + tList2(i) + " SELECT * FROM [" + Path.Combine(cfg.DirSys, cDB_Sys) + "]." + tList2(i) : cd.ExecuteNonQuery()
+                            cd.CommandText = "DELETE * FROM " + mainTables(i) + " WHERE id>0" : cd.ExecuteNonQuery()
+                            cd.CommandText = "INSERT INTO " + mainTables(i) + " SELECT * FROM [" + Path.Combine(cfg.DirSys, cDB_Sys) + "]." + mainTables(i) : cd.ExecuteNonQuery()
                     End Select
                     cd.Dispose()
                 Case "obj_sty_sts"
-                    ddTbl = cn.GetOleDbSchemaTable(Data.OleDb.OleDbSchemaGuid.Columns, New Object() {Nothing, Nothing, tList2(i), Nothing})
+                    ddTbl = cn.GetOleDbSchemaTable(Data.OleDb.OleDbSchemaGuid.Columns, New Object() {Nothing, Nothing, mainTables(i), Nothing})
                     Dim n As String = ""
                     For j As Integer = 0 To ddTbl.Rows.Count - 1
                         ' Every column except id is listed, so the template rows get fresh ids.
@@ -170,19 +170,19 @@ Module mMain
                     Next
                     If n.Length > 0 Then
                         n = Mid(n, 2)
-                        Dim cd As New Data.OleDb.OleDbCommand("DELETE * FROM " + tList2(i) + " WHERE sty>0", cn) : cd.ExecuteNonQuery()
-                        cd.CommandText = "INSERT INTO " + tList2(i) + " SELECT " + n + " FROM [" + Path.Combine(cfg.DirSys, cDB_Sys) + "]." + tList2(i) : cd.ExecuteNonQuery() : cd.Dispose()
+                        Dim cd As New Data.OleDb.OleDbCommand("DELETE * FROM " + mainTables(i) + " WHERE sty>0", cn) : cd.ExecuteNonQuery()
+                        cd.CommandText = "INSERT INTO " + mainTables(i) + " SELECT " + n + " FROM [" + Path.Combine(cfg.DirSys, cDB_Sys) + "]." + mainTables(i) : cd.ExecuteNonQuery() : cd.Dispose()
                     End If
                 Case Else
                     ' Tables whose names start with an underscore are dropped, not copied.
-                    If tList2(i).ToString.StartsWith("_") = True Then
-                        Dim cd As New Data.OleDb.OleDbCommand("DROP TABLE " + tList2(i), cn) : cd.ExecuteNonQuery() : cd.Dispose()
+                    If mainTables(i).ToString.StartsWith("_") = True Then
+                        Dim cd As New Data.OleDb.OleDbCommand("DROP TABLE " + mainTables(i), cn) : cd.ExecuteNonQuery() : cd.Dispose()
                     Else
                         ' Missing columns are added before the copy below, so SELECT * lines up
                         ' with the template's columns.
-                        If tList2(i) = "pnl" Then
-                            ddTbl = cn.GetOleDbSchemaTable(Data.OleDb.OleDbSchemaGuid.Columns, New Object() {Nothing, Nothing, tList2(i), Nothing})
-                            Dim exists As Boolean() = New Boolean(02) {}
+                        If mainTables(i) = "pnl" Then
+                            ddTbl = cn.GetOleDbSchemaTable(Data.OleDb.OleDbSchemaGuid.Columns, New Object() {Nothing, Nothing, mainTables(i), Nothing})
+                            Dim exists As Boolean() = New Boolean(2) {}
                             For j As Integer = 0 To ddTbl.Rows.Count - 1
                                 Dim n As String = ddTbl.Rows(j).Item("COLUMN_NAME").ToString.ToLower
                                 Select Case n
@@ -196,23 +196,23 @@ Module mMain
                             If exists(1) = False Then cmd.CommandText = "ALTER TABLE pnl ADD COLUMN chkv SMALLINT UNSIGNED" : cmd.ExecuteNonQuery()
                             If exists(2) = False Then cmd.CommandText = "ALTER TABLE pnl ADD COLUMN chkvv SMALLINT UNSIGNED" : cmd.ExecuteNonQuery()
                             cmd.Dispose()
-                        ElseIf tList2(i) = "pnl_serie" Then
-                            ddTbl = cn.GetOleDbSchemaTable(Data.OleDb.OleDbSchemaGuid.Columns, New Object() {Nothing, Nothing, tList2(i), Nothing})
-                            Dim exists3 As Boolean = False
-                            Dim exists4 As Boolean = False
+                        ElseIf mainTables(i) = "pnl_serie" Then
+                            ddTbl = cn.GetOleDbSchemaTable(Data.OleDb.OleDbSchemaGuid.Columns, New Object() {Nothing, Nothing, mainTables(i), Nothing})
+                            Dim existsCpy As Boolean = False
+                            Dim existsCvt As Boolean = False
                             For j As Integer = 0 To ddTbl.Rows.Count - 1
-                                If ddTbl.Rows(j).Item("COLUMN_NAME").ToString.ToLower = "cpy" Then exists3 = True
-                                If ddTbl.Rows(j).Item("COLUMN_NAME").ToString.ToLower = "cvt" Then exists4 = True
+                                If ddTbl.Rows(j).Item("COLUMN_NAME").ToString.ToLower = "cpy" Then existsCpy = True
+                                If ddTbl.Rows(j).Item("COLUMN_NAME").ToString.ToLower = "cvt" Then existsCvt = True
                             Next
                             Dim cmd As New Data.OleDb.OleDbCommand("", cn)
-                            If exists3 = False Then cmd.CommandText = "ALTER TABLE pnl_serie ADD COLUMN cpy VARCHAR(255)" : cmd.ExecuteNonQuery()
-                            If exists4 = False Then cmd.CommandText = "ALTER TABLE pnl_serie ADD COLUMN cvt SMALLINT UNSIGNED" : cmd.ExecuteNonQuery()
+                            If existsCpy = False Then cmd.CommandText = "ALTER TABLE pnl_serie ADD COLUMN cpy VARCHAR(255)" : cmd.ExecuteNonQuery()
+                            If existsCvt = False Then cmd.CommandText = "ALTER TABLE pnl_serie ADD COLUMN cvt SMALLINT UNSIGNED" : cmd.ExecuteNonQuery()
                             cmd.Dispose()
                         End If
                         ' Every table not named above is fully replaced by the template's
                         ' contents.
-                        Dim cd As New Data.OleDb.OleDbCommand("DELETE * FROM " + tList2(i), cn) : cd.ExecuteNonQuery()
-                        cd.CommandText = "INSERT INTO " + tList2(i) + " SELECT * FROM [" + Path.Combine(cfg.DirSys, cDB_Sys) + "]." + tList2(i) : cd.ExecuteNonQuery() : cd.Dispose()
+                        Dim cd As New Data.OleDb.OleDbCommand("DELETE * FROM " + mainTables(i), cn) : cd.ExecuteNonQuery()
+                        cd.CommandText = "INSERT INTO " + mainTables(i) + " SELECT * FROM [" + Path.Combine(cfg.DirSys, cDB_Sys) + "]." + mainTables(i) : cd.ExecuteNonQuery() : cd.Dispose()
                     End If
             End Select
         Next
@@ -227,8 +227,8 @@ Module mMain
         Dim cds As New Data.OleDb.OleDbCommand : cds.Connection = cn
         ' SELECT INTO creates each missing table with the template's columns and rows. It runs
         ' after the loop, so those tables are not touched by the alignment rules above.
-        For i As Integer = 0 To tList3.Count - 1
-            cds.CommandText = "SELECT * INTO " + tList3(i) + " FROM [" + Path.Combine(cfg.DirSys, cDB_Sys) + "]." + tList3(i) : cds.ExecuteNonQuery()
+        For i As Integer = 0 To missingTables.Count - 1
+            cds.CommandText = "SELECT * INTO " + missingTables(i) + " FROM [" + Path.Combine(cfg.DirSys, cDB_Sys) + "]." + missingTables(i) : cds.ExecuteNonQuery()
         Next
         cds.Dispose()
 
@@ -379,7 +379,7 @@ Module mMain
                 GetTbl = "tbl"
             Case db.Anagrafiche.tblcalc
                 GetTbl = "tblcalc"
-            ' All event types share the eol table. Unmatched types return "".
+            ' ev and the event types from ev_cat to ev_snt share the eol table. Unmatched types return "".
             Case db.Anagrafiche.ev, db.Anagrafiche.ev_cat To db.Anagrafiche.ev_snt
                 GetTbl = "eol"
             Case db.Anagrafiche.obj_sty
@@ -520,29 +520,29 @@ Module mMain
                 ' whose cpy starts with the program's cpy.
                 sSQL = "SELECT id FROM pnl WHERE (id=" + bPanelDataFile(0).ToString + ") AND " + sSQL
                 '
-                Dim bPanelId As Long = Val(mEnvironment.GetFieldValue(sSQL, "id", mEnvironment.cnMain))
-                If bPanelId = bPanelDataFile(0) Then
+                Dim panelId As Long = Val(mEnvironment.GetFieldValue(sSQL, "id", mEnvironment.cnMain))
+                If panelId = bPanelDataFile(0) Then
                     OpenPrg(sPath, fParent)
                 Else
                     Dim msg As String = mEnvironment.GetTXT(816, mEnvironment.cnMain)
-                    MsgBox(msg, MsgBoxStyle.OkOnly, mEnvironment.myCfg.SoftwareName).ToString.ToLower()
+                    MsgBox(msg, MsgBoxStyle.OkOnly, mEnvironment.myCfg.SoftwareName)
                 End If
             Case ".mem"
                 'import memory file
                 Dim bPanelDataFile As Byte()
                 bPanelDataFile = File.ReadAllBytes(sPath)
                 '
-                Dim bPanelId As Long = Val(mEnvironment.GetFieldValue("SELECT id FROM pnl WHERE id=" + bPanelDataFile(0).ToString, "id", mEnvironment.cnMain))
-                If bPanelId = bPanelDataFile(0) Then
+                Dim panelId As Long = Val(mEnvironment.GetFieldValue("SELECT id FROM pnl WHERE id=" + bPanelDataFile(0).ToString, "id", mEnvironment.cnMain))
+                If panelId = bPanelDataFile(0) Then
 
                     ' The favourites file must belong to the same panel. When its first byte
                     ' differs, it is dropped and the memory file opens alone.
                     If System.IO.File.Exists(sFavPath) Then
                         bPanelDataFile = File.ReadAllBytes(sFavPath)
-                        If bPanelDataFile(0) <> bPanelId Then
+                        If bPanelDataFile(0) <> panelId Then
                             sFavPath = ""
                             Dim msg As String = mEnvironment.GetTXT(2096, mEnvironment.cnMain)
-                            MsgBox(msg, MsgBoxStyle.OkOnly, mEnvironment.myCfg.SoftwareName).ToString.ToLower()
+                            MsgBox(msg, MsgBoxStyle.OkOnly, mEnvironment.myCfg.SoftwareName)
                         End If
                     End If
 
@@ -550,7 +550,7 @@ Module mMain
 
                 Else
                     Dim msg As String = mEnvironment.GetTXT(816, mEnvironment.cnMain)
-                    MsgBox(msg, MsgBoxStyle.OkOnly, mEnvironment.myCfg.SoftwareName).ToString.ToLower()
+                    MsgBox(msg, MsgBoxStyle.OkOnly, mEnvironment.myCfg.SoftwareName)
                 End If
             Case Else
                 ' Other extensions are passed to the shell, which opens them in their associated
@@ -591,8 +591,7 @@ Module mMain
         ' 48 become 32. For example, a request for 24 with Tag "32" applies 32 again.
         If Val(tlb.Tag) = iconsize Then Exit Sub
         If iconsize <> 16 And iconsize <> 48 Then iconsize = 32
-        Dim sz As New Size(iconsize, iconsize)
-        tlb.ImageScalingSize = sz
+        tlb.ImageScalingSize = New Size(iconsize, iconsize)
         For i = 0 To tlb.Items.Count - 1
             ' Switching to None and back to SizeToFit makes each item take the new
             ' ImageScalingSize.
@@ -631,8 +630,6 @@ Module mMain
         tlb.Visible = Not mdi
     End Sub
     Sub Set_MainMenu_MDI(ByVal mdi As Integer)
-        Dim fileToolStripMenuItem As ToolStripMenuItem = fMain.mnu.Items(0)
-        '
         fMain.mnuSep.Visible = Application.OpenForms.Count > 1
         fMain.mnuCloseMdiChild.Visible = Application.OpenForms.Count > 1
     End Sub
@@ -699,12 +696,12 @@ Module mMain
         Next
         '
         'updating loc
-        Dim f3 As Form = fMain.ActiveMdiChild
-        If f3 IsNot Nothing Then
+        Dim fActive As Form = fMain.ActiveMdiChild
+        If fActive IsNot Nothing Then
             ' The active child is hidden and shown again to apply the new merge settings. Its
             ' location is saved first and restored after Show.
-            Dim ptLoc As Point = f3.Location
-            f3.Hide() : f3.Show() : f3.Location = ptLoc
+            Dim ptLoc As Point = fActive.Location
+            fActive.Hide() : fActive.Show() : fActive.Location = ptLoc
         End If
         fMain.ResumeLayout()
     End Sub
