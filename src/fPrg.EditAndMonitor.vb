@@ -293,11 +293,11 @@ Partial Public Class fPrg
                     RefreshRow(R, myCN, myComm.Prg)
                 Case "tw2"
                     If trw2.Tag <> "" Then
-                        n2.Text = TRW_GetNodeText(Val(n2.Name), myComm.Prg, myCN, 0, 0)
-                        ix = Val(GetParameter(n2.Tag, "ix:"))
-                        LoadData(Val(trw2.Tag), n2.Name, myCN, grd, myComm.Prg)
+                        nodeTrw2.Text = TRW_GetNodeText(Val(nodeTrw2.Name), myComm.Prg, myCN, 0, 0)
+                        ix = Val(GetParameter(nodeTrw2.Tag, "ix:"))
+                        LoadData(Val(trw2.Tag), nodeTrw2.Name, myCN, grd, myComm.Prg)
                     Else
-                        RefreshNode2(n2, myCN, myComm.Prg)
+                        RefreshNode2(nodeTrw2, myCN, myComm.Prg)
                     End If
                 Case Else
                     ' Unknown targets clear idh, so the final reload below is skipped.
@@ -349,13 +349,13 @@ Partial Public Class fPrg
             ' The grid is reloaded from whichever tree drives it. When trw2.Tag is set, the "tw2"
             ' case above has already reloaded it.
             If sp1.Panel2Collapsed Then
-                node1 = GetParameter(n1.Tag, "id:")
+                node1 = GetParameter(nodeTrw1.Tag, "id:")
                 node2 = 0
                 LoadData(Val(node1), Val(node2), myCN, grd, myComm.Prg)
             ElseIf trw2.Tag <> "" Then
             Else
-                node1 = GetParameter(n2.Tag, "id:")
-                node2 = GetParameter(n2.Tag, "ix:")
+                node1 = GetParameter(nodeTrw2.Tag, "id:")
+                node2 = GetParameter(nodeTrw2.Tag, "ix:")
                 LoadData(Val(node1), Val(node2), myCN, grd, myComm.Prg)
             End If
             ' Assumes the reload keeps the same layout, so R and C still point at the edited cell.

@@ -81,7 +81,7 @@ Partial Public Class fPrg
                         stSQL = GetItemLabel(0, rd, buf)
                         If Not IsDBNull(rd.Item("indent")) Then stSQL = Space(rd.Item("indent")) & stSQL
                         c = g.Columns.Add("", stSQL)
-                        g.Columns(c).HeaderCell.Style.ForeColor = n1.ForeColor
+                        g.Columns(c).HeaderCell.Style.ForeColor = nodeTrw1.ForeColor
                         If Not IsDBNull(rd.Item("adv")) Then
                             If rd.Item("adv") > 0 Then g.Columns(c).HeaderCell.Style.ForeColor = AdvColor
                         End If

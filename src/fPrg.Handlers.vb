@@ -17,7 +17,7 @@ Partial Public Class fPrg
         ' trw1 must have a selected node here, because the path is built from both trees.
         lblPath.Text = trw1.SelectedNode.FullPath & trw1.PathSeparator & e.Node.FullPath
         e.Node.BackColor = SystemColors.ControlLight
-        n2 = e.Node
+        nodeTrw2 = e.Node
 
         ' Lets the path label and node highlight repaint before the slower load.
         Application.DoEvents()
@@ -525,13 +525,13 @@ Partial Public Class fPrg
             rd.Close()
             cm.Dispose()
 
-            ' The grid is reloaded for n2, the node last selected in trw2, using its 1-based index
+            ' The grid is reloaded for nodeTrw2, the node last selected in trw2, using its 1-based index
             ' as in AfterSelect.
-            idp = GetParameter(n2.Tag, "id:")
-            ixToPaste = GetParameter(n2.Tag, "ix:")
+            idp = GetParameter(nodeTrw2.Tag, "id:")
+            ixToPaste = GetParameter(nodeTrw2.Tag, "ix:")
             LoadData(Val(idp), ixToPaste, myCN, grd, myComm.Prg)
 
-            RefreshNode2(n2, myCN, myComm.Prg)
+            RefreshNode2(nodeTrw2, myCN, myComm.Prg)
         End If
     End Sub
 

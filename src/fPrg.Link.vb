@@ -6,26 +6,24 @@ Partial Public Class fPrg
 
     Private Sub SendCommandBlockParameter(ByVal cmdix As Integer, ByVal trw As TreeView, ByVal cmdText As String)
         IO.File.WriteAllBytes(myPrgFile, myComm.Prg.ToArray)
-        Dim n As Integer
-        n = GetNumRipBlock(trw)
-        If n = 0 Then Exit Sub
-        Dim pnl As Long
-        pnl = GetParameter(trw.SelectedNode.Tag, "id:")
+        If GetNumRipBlock(trw) = 0 Then Exit Sub
+        Dim idp As Long
+        idp = GetParameter(trw.SelectedNode.Tag, "id:")
         Dim ix As Long
         ' indice del nodo da 0 (i nodi di trw1 non hanno ix:)
         ix = Math.Max(Val(GetParameter(trw.SelectedNode.Tag, "ix:")) - 1, 0)
-        Dim cmdx As New OleDbCommand("SELECT * FROM structd WHERE rip<>0 And idp=" & pnl.ToString & " ORDER BY id", myCN)
+        Dim cmdx As New OleDbCommand("SELECT * FROM structd WHERE rip<>0 And idp=" & idp.ToString & " ORDER BY id", myCN)
         Dim rX As OleDbDataReader = cmdx.ExecuteReader
-        Dim n2 As Integer
-        Dim cOMMAND As List(Of Byte)
+        Dim rip As Integer
+        Dim block As List(Of Byte)
         ' un blocco per riga (e per ognuna delle nrip ripetizioni ogni offsetrip byte), posizione come in cmnuTrw2Reset
         Do While rX.Read
-            For n2 = 0 To Math.Max(rX("nrip"), 1) - 1
-                Dim p As Integer = rX("sb") + ix * rX("offset") + n2 * rX("offsetrip")
+            For rip = 0 To Math.Max(rX("nrip"), 1) - 1
+                Dim p As Integer = rX("sb") + ix * rX("offset") + rip * rX("offsetrip")
                 If rX("offset2") = 1 Then p += ix \ 8
                 If rX("offset2") = 2 Then p += ix Mod 8
-                cOMMAND = ParBlock(p, rX("nb"), If(rX("mb") = -1, 1 << (ix Mod 8), rX("mb")), myComm.Prg)
-                myComm.SetCommand(cmdix, cOMMAND, cmdText)
+                block = ParBlock(p, rX("nb"), If(rX("mb") = -1, 1 << (ix Mod 8), rX("mb")), myComm.Prg)
+                myComm.SetCommand(cmdix, block, cmdText)
             Next
         Loop
         rX.Close()
@@ -132,9 +130,9 @@ Partial Public Class fPrg
     End Sub
     Private Sub cmnuTrw2Reset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmnuTrw2Reset.Click
         ' The reset applies only to fields marked copia in structd for the selected node.
-        If IsNothing(n2) Then Exit Sub
+        If IsNothing(nodeTrw2) Then Exit Sub
         Dim ix As Integer = 0
-        Dim idp As String = GetParameter(n2.Tag, "id:")
+        Dim idp As String = GetParameter(nodeTrw2.Tag, "id:")
         Dim cmD As New OleDbCommand("SELECT * from structd WHERE copia<>0 And idp=?", myCN)
         cmD.Parameters.AddWithValue("@idp", Val(idp))
         Dim r As OleDbDataReader = cmD.ExecuteReader
@@ -150,7 +148,7 @@ Partial Public Class fPrg
                 Dim j, k
                 ' The ix: tag counts from 1, so it is made zero-based for the offsets here.
                 ' LoadData below receives the tag value again.
-                ix = GetParameter(n2.Tag, "ix:") - 1
+                ix = GetParameter(nodeTrw2.Tag, "ix:") - 1
                 Do While r.Read
                     If r.Item("nrip") = 0 Then
                         ' The field position is sb plus ix times offset. offset2 = 1 adds ix \ 8,
@@ -203,10 +201,10 @@ Partial Public Class fPrg
         End If
         r.Close()
         cmD.Dispose()
-        idp = GetParameter(n2.Tag, "id:")
-        ix = GetParameter(n2.Tag, "ix:")
+        idp = GetParameter(nodeTrw2.Tag, "id:")
+        ix = GetParameter(nodeTrw2.Tag, "ix:")
         LoadData(Val(idp), ix, myCN, grd, myComm.Prg)
-        RefreshNode2(n2, myCN, myComm.Prg)
+        RefreshNode2(nodeTrw2, myCN, myComm.Prg)
     End Sub
 
     Private Sub BGWConnect_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BGWConnect.DoWork

@@ -642,7 +642,7 @@ Partial Public Class fPrg
     Private Sub trw1_BeforeSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles trw1.BeforeSelect
         ' Removes the highlight from the previously selected node before the new one is
         ' highlighted.
-        If Not IsNothing(n1) Then n1.BackColor = trw1.BackColor
+        If Not IsNothing(nodeTrw1) Then nodeTrw1.BackColor = trw1.BackColor
     End Sub
 
     Private Sub trw1_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles trw1.AfterSelect
@@ -663,7 +663,7 @@ Partial Public Class fPrg
         'path
         lblPath.Text = e.Node.FullPath
         e.Node.BackColor = SystemColors.ControlLight
-        n1 = e.Node
+        nodeTrw1 = e.Node
 
         ' Lets the new highlight and path paint before the possibly slow load.
         Application.DoEvents()
@@ -712,7 +712,7 @@ Partial Public Class fPrg
     End Sub
 
     Private Sub trw2_BeforeSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles trw2.BeforeSelect
-        If Not IsNothing(n2) Then n2.BackColor = trw2.BackColor
+        If Not IsNothing(nodeTrw2) Then nodeTrw2.BackColor = trw2.BackColor
     End Sub
 
 End Class

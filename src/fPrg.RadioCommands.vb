@@ -43,13 +43,13 @@ Partial Public Class fPrg
 
         Select Case i
             Case 1
-                S = mEnvironment.GetObj(52)
+                S = mEnvironment.GetObj(mConst.tObj.SOUNDPHRASE)
             Case 2
-                S = mEnvironment.GetObj(61)
+                S = mEnvironment.GetObj(mConst.tObj.SOUNDTABS)
             Case 3
-                S = mEnvironment.GetObj(50)
+                S = mEnvironment.GetObj(mConst.tObj.AIRAC)
             Case 4
-                S = mEnvironment.GetObj(53)
+                S = mEnvironment.GetObj(mConst.tObj.SOUNDTITLES)
             Case 5
                 S = "VOXIA"
             Case 6
@@ -65,9 +65,6 @@ Partial Public Class fPrg
 
     Private Sub AddRadioTlbButton(ByVal ix As Integer, ByVal key As String,
     ByVal img As String, ByVal tlb As ToolStrip)
-        Dim S As String = ""
-
-        Dim _margins As Padding
         Dim _padding As New Padding(2, 1, 1, 1)
         Dim btnSep As ToolStripSeparator
         Dim btnLbl As ToolStripLabel
@@ -115,8 +112,7 @@ Partial Public Class fPrg
                 cmb.DropDownItems(1).Name = key & "|" & ix.ToString & "|144"
                 AddHandler cmb.DropDownItems(1).Click, AddressOf RadioCommandClick
 
-                _margins = New Padding(2)
-                cmb.Margin = _margins
+                cmb.Margin = New Padding(2)
                 cmb.Padding = _padding
                 ' Every item built here is added disabled, and nothing in this method enables it.
                 cmb.Enabled = False
@@ -153,8 +149,7 @@ Partial Public Class fPrg
                 cmb.DropDownItems(2).Name = key & "|" & ix.ToString & "|147"
                 AddHandler cmb.DropDownItems(2).Click, AddressOf RadioCommandClick
 
-                _margins = New Padding(2)
-                cmb.Margin = _margins
+                cmb.Margin = New Padding(2)
                 cmb.Padding = _padding
 
                 cmb.Alignment = ToolStripItemAlignment.Right
@@ -192,8 +187,7 @@ Partial Public Class fPrg
                 cmb.DropDownItems(2).Name = key & "|" & ix.ToString & "|142"
                 AddHandler cmb.DropDownItems(2).Click, AddressOf RadioCommandClick
 
-                _margins = New Padding(2)
-                cmb.Margin = _margins
+                cmb.Margin = New Padding(2)
                 cmb.Padding = _padding
 
                 cmb.Alignment = ToolStripItemAlignment.Right
@@ -224,8 +218,7 @@ Partial Public Class fPrg
                     btnLbl.Visible = False
                 End If
 
-                _margins = New Padding(2, 4, 2, 2)
-                btnLbl.Margin = _margins
+                btnLbl.Margin = New Padding(2, 4, 2, 2)
                 btnLbl.Padding = _padding
 
                 btnLbl.Enabled = False
@@ -245,7 +238,7 @@ Partial Public Class fPrg
         myName = myName.Remove(0, myBit + 1)
         myBit = myName.IndexOf("|")
         Dim myAddress As Integer = Val(myName.Remove(myBit))
-        Dim myUOM As Integer = CInt(myName.Remove(0, myBit + 1))
+        Dim cmdCode As Integer = CInt(myName.Remove(0, myBit + 1))
         Dim _command As New List(Of Byte)
 
         ' myBit is reused here to hold the bit count (maxi) of the object on the current panel.
@@ -262,11 +255,11 @@ Partial Public Class fPrg
 
         ' Sets only the single bit for the 1-based address, e.g. address 10 sets byte 1 to 2. The
         ' address must lie between 1 and maxi, or the index falls outside the buffer.
-        _command(((myAddress) - 1) \ 8) =
-            _command(((myAddress) - 1) \ 8) Or 2 ^ (((myAddress) - 1) Mod 8)
+        _command((myAddress - 1) \ 8) =
+            _command((myAddress - 1) \ 8) Or 2 ^ ((myAddress - 1) Mod 8)
 
         ' The menu text is passed along with the command code and bit buffer.
-        myComm.SetCommand(myUOM, _command, sender.text)
+        myComm.SetCommand(cmdCode, _command, sender.text)
 
 
     End Sub

@@ -6,12 +6,11 @@ Partial Public Class fPrg
     Private StartConnectionAddress As String = ""
     Private LoadingData As Boolean = False
 
-    Private EditCellRow As Integer = -1    ' variables used for editing of ObjectEditorDataGridView cell/row
+    Private EditCellRow As Integer = -1    ' variables used for editing of grd cell/row
     Private EditCellColumn As Integer = -1
 
-    Private n1 As New TreeNode
-    Private n2 As New TreeNode
-    Private cntr As Integer = 0
+    Private nodeTrw1 As New TreeNode
+    Private nodeTrw2 As New TreeNode
     ''' <summary>
     ''' Starts False so a newly opened window reports no unsaved changes.
     ''' </summary>
