@@ -52,8 +52,8 @@ Partial Public Class fPrg
     Private Sub SendCommandSingleParameter(ByVal cmdix As Integer, ByVal cmdText As String)
         ' The program image is written to disk before any command is queued.
         IO.File.WriteAllBytes(myPrgFile, myComm.Prg.ToArray)
-        Dim idk As Long
-        Dim ca As Long
+        Dim id As Long
+        Dim ix As Long
         Dim ixp As Long
         Dim i As Integer
         Dim cmdx As OleDbCommand
@@ -61,10 +61,10 @@ Partial Public Class fPrg
         Dim bb As List(Of Byte)
         For i = 0 To grd.SelectedCells.Count - 1
             ' Each selected cell's tag carries id:, ix:, ixp: and, optionally, audio:.
-            idk = Val(GetParameter(grd.SelectedCells(i).Tag, "id:"))
-            ca = Val(GetParameter(grd.SelectedCells(i).Tag, "ix:"))
+            id = Val(GetParameter(grd.SelectedCells(i).Tag, "id:"))
+            ix = Val(GetParameter(grd.SelectedCells(i).Tag, "ix:"))
             ixp = Val(GetParameter(grd.SelectedCells(i).Tag, "ixp:"))
-            cmdx = New OleDbCommand("SELECT * FROM struct WHERE id=" & idk.ToString, myCN)
+            cmdx = New OleDbCommand("SELECT * FROM struct WHERE id=" & id.ToString, myCN)
             rX = cmdx.ExecuteReader
             If rX.HasRows Then
                 rX.Read()
@@ -80,7 +80,7 @@ Partial Public Class fPrg
                     End If
                 End If
 
-                bb = GetBlockSingleParameter(cmdix, ca, ixp, rX, myComm.Prg)
+                bb = GetBlockSingleParameter(cmdix, ix, ixp, rX, myComm.Prg)
                 ' No parameter command is queued when no block is built for the cell.
                 If Not IsNothing(bb) Then
                     myComm.SetCommand(cmdix, bb, cmdText)
@@ -96,20 +96,20 @@ Partial Public Class fPrg
                     If IsNothing(bb) Then bb = New List(Of Byte)
                     bb.Clear()
                     bb.Add(GetAudioIndexByObj(file))
-                    ' The message number is ca, or ixp when ca is 0, sent low byte first. For
+                    ' The message number is ix, or ixp when ix is 0, sent low byte first. For
                     ' example, 300 becomes 44, 1. Only values up to 65535 fit.
-                    If ca = 0 Then
+                    If ix = 0 Then
                         bb.Add(ixp Mod 256)
                         bb.Add(ixp \ 256)
                     Else
-                        bb.Add(ca Mod 256)
-                        bb.Add(ca \ 256)
+                        bb.Add(ix Mod 256)
+                        bb.Add(ix \ 256)
                     End If
 
                     If cmdix = 42 Then 'download from vm
-                        ' The local file name is the audio object name followed by ca and ".wav",
+                        ' The local file name is the audio object name followed by ix and ".wav",
                         ' for example name & "12.wav".
-                        file = IO.Path.Combine(GetAudioDir(myPrgFile), file & ca.ToString & ".wav")
+                        file = IO.Path.Combine(GetAudioDir(myPrgFile), file & ix.ToString & ".wav")
                         If IO.File.Exists(file) Then
                             Dim b() As Byte = IO.File.ReadAllBytes(file)
                             bb.AddRange(b)
@@ -133,9 +133,9 @@ Partial Public Class fPrg
         If IsNothing(nodeTrw2) Then Exit Sub
         Dim ix As Integer = 0
         Dim idp As String = GetParameter(nodeTrw2.Tag, "id:")
-        Dim cmD As New OleDbCommand("SELECT * from structd WHERE copia<>0 And idp=?", myCN)
-        cmD.Parameters.AddWithValue("@idp", Val(idp))
-        Dim r As OleDbDataReader = cmD.ExecuteReader
+        Dim cmd As New OleDbCommand("SELECT * from structd WHERE copia<>0 And idp=?", myCN)
+        cmd.Parameters.AddWithValue("@idp", Val(idp))
+        Dim r As OleDbDataReader = cmd.ExecuteReader
         If r.HasRows Then
             ' The default image is the file in DirSys named after the panel type in Prg(0), for
             ' example "14.prg". If that file is missing, nothing is restored, but the grid and
@@ -144,7 +144,7 @@ Partial Public Class fPrg
             If IO.File.Exists(file) Then
                 Dim b() As Byte = IO.File.ReadAllBytes(file)
                 Dim currPos As Long
-                Dim val1 As Integer
+                Dim bit As Integer
                 Dim j, k
                 ' The ix: tag counts from 1, so it is made zero-based for the offsets here.
                 ' LoadData below receives the tag value again.
@@ -167,9 +167,9 @@ Partial Public Class fPrg
                             ' a mask: its bits come from the default file and the rest of the
                             ' current byte is kept.
                             If r.Item("mb") = -1 Then
-                                val1 = 0
-                                If b(currPos + j - 1) And 2 ^ (ix Mod 8) Then val1 = 1
-                                myComm.Prg(currPos + j - 1) = (myComm.Prg(currPos + j - 1) And Not (2 ^ (ix Mod 8))) Or (val1 * (2 ^ (ix Mod 8)))
+                                bit = 0
+                                If b(currPos + j - 1) And 2 ^ (ix Mod 8) Then bit = 1
+                                myComm.Prg(currPos + j - 1) = (myComm.Prg(currPos + j - 1) And Not (2 ^ (ix Mod 8))) Or (bit * (2 ^ (ix Mod 8)))
                             Else
                                 myComm.Prg(currPos + j - 1) = (myComm.Prg(currPos + j - 1) And (Not r.Item("mb"))) Or (b(currPos + j - 1) And r.Item("mb"))
                             End If
@@ -187,9 +187,9 @@ Partial Public Class fPrg
                             End Select
                             For k = 1 To r.Item("nb")
                                 If r.Item("mb") = -1 Then
-                                    val1 = 0
-                                    If b(currPos + k - 1) And 2 ^ (ix Mod 8) Then val1 = 1
-                                    myComm.Prg(currPos + k - 1) = (myComm.Prg(currPos + k - 1) And Not (2 ^ (ix Mod 8))) Or (val1 * (2 ^ (ix Mod 8)))
+                                    bit = 0
+                                    If b(currPos + k - 1) And 2 ^ (ix Mod 8) Then bit = 1
+                                    myComm.Prg(currPos + k - 1) = (myComm.Prg(currPos + k - 1) And Not (2 ^ (ix Mod 8))) Or (bit * (2 ^ (ix Mod 8)))
                                 Else
                                     myComm.Prg(currPos + k - 1) = (myComm.Prg(currPos + k - 1) And (Not r.Item("mb"))) Or (b(currPos + k - 1) And r.Item("mb"))
                                 End If
@@ -200,7 +200,7 @@ Partial Public Class fPrg
             End If
         End If
         r.Close()
-        cmD.Dispose()
+        cmd.Dispose()
         idp = GetParameter(nodeTrw2.Tag, "id:")
         ix = GetParameter(nodeTrw2.Tag, "ix:")
         LoadData(Val(idp), ix, myCN, grd, myComm.Prg)
