@@ -3,7 +3,7 @@ Imports System.Data.OleDb
 Partial Public Class fPrg
     Inherits System.Windows.Forms.Form
 
-#Region "Form1 - Declaration"
+#Region "fPrg - Declaration"
     Public Structure tColor
         Dim backcolor As Color
         Dim forecolor As Color
@@ -11,11 +11,11 @@ Partial Public Class fPrg
 
 #End Region
 
-#Region "Form1 - Variables"
+#Region "fPrg - Variables"
 
 #End Region
 
-#Region "Form1 - Subroutine"
+#Region "fPrg - Subroutine"
 
     Private Sub OpenMemory()
         ' Can be called from other threads; the work is moved to the UI thread.
@@ -52,27 +52,26 @@ Partial Public Class fPrg
             If trw2.Nodes.Count = 0 Then
                 sp1.Panel2Collapsed = True
                 sp2.Panel2Collapsed = True
-                Dim n As String = GetParameter(trw1.SelectedNode.Tag, "id:")
-                LoadData(n, 0, myCN, grd, myComm.Prg)
+                LoadData(GetParameter(trw1.SelectedNode.Tag, "id:"), 0, myCN, grd, myComm.Prg)
             Else
                 sp2.Panel2Collapsed = True
-                Dim idh, AH As String
+                Dim idp, ix As String
                 If trw2.Tag <> "" Then
-                    idh = trw2.Tag
-                    AH = trw2.SelectedNode.Name
+                    idp = trw2.Tag
+                    ix = trw2.SelectedNode.Name
                     ' Nodes named below 5 have no grid data, so the grid is emptied and the method
                     ' returns.
-                    If Val(AH) < 5 Then
+                    If Val(ix) < 5 Then
                         grd.Rows.Clear()
                         grd.Columns.Clear()
                         Me.Cursor = Cursors.Default
                         Exit Sub
                     End If
                 Else
-                    idh = GetParameter(trw2.SelectedNode.Tag, "id:")
-                    AH = GetParameter(trw2.SelectedNode.Tag, "ix:")
+                    idp = GetParameter(trw2.SelectedNode.Tag, "id:")
+                    ix = GetParameter(trw2.SelectedNode.Tag, "ix:")
                 End If
-                LoadData(Val(idh), Val(AH), myCN, grd, myComm.Prg)
+                LoadData(Val(idp), Val(ix), myCN, grd, myComm.Prg)
                 TRW2_SetMenu1()
             End If
             ' Restores the cell that was current before the reload.
@@ -305,11 +304,11 @@ Partial Public Class fPrg
             End Select
         End If
 
-        ' 2 is the default so the block is skipped for a single cell; the prompt appears only with
-        ' more than one selected cell, and OK returns 1.
-        Dim myR As Integer = 2
+        ' Cancel is the default so the block is skipped for a single cell; the prompt appears only
+        ' with more than one selected cell.
+        Dim myR As Integer = MsgBoxResult.Cancel
         If grd.SelectedCells.Count > 1 Then myR = MsgBox(GetTXT(728, cnMain), MsgBoxStyle.OkCancel + MsgBoxStyle.Question, myCfg.SoftwareName)
-        If myR = 1 Then
+        If myR = MsgBoxResult.Ok Then
             Dim myV As String = ""
             For i As Integer = 0 To grd.SelectedCells.Count - 1
                 If grd.SelectedCells(i).RowIndex <> R Or grd.SelectedCells(i).ColumnIndex <> C Then
@@ -345,18 +344,18 @@ Partial Public Class fPrg
         End If
 
         If idh.Length > 0 Then
-            Dim node1 As String = "", node2 As String = ""
+            Dim nodeId As String = "", nodeIx As String = ""
             ' The grid is reloaded from whichever tree drives it. When trw2.Tag is set, the "tw2"
             ' case above has already reloaded it.
             If sp1.Panel2Collapsed Then
-                node1 = GetParameter(nodeTrw1.Tag, "id:")
-                node2 = 0
-                LoadData(Val(node1), Val(node2), myCN, grd, myComm.Prg)
+                nodeId = GetParameter(nodeTrw1.Tag, "id:")
+                nodeIx = 0
+                LoadData(Val(nodeId), Val(nodeIx), myCN, grd, myComm.Prg)
             ElseIf trw2.Tag <> "" Then
             Else
-                node1 = GetParameter(nodeTrw2.Tag, "id:")
-                node2 = GetParameter(nodeTrw2.Tag, "ix:")
-                LoadData(Val(node1), Val(node2), myCN, grd, myComm.Prg)
+                nodeId = GetParameter(nodeTrw2.Tag, "id:")
+                nodeIx = GetParameter(nodeTrw2.Tag, "ix:")
+                LoadData(Val(nodeId), Val(nodeIx), myCN, grd, myComm.Prg)
             End If
             ' Assumes the reload keeps the same layout, so R and C still point at the edited cell.
             grd.CurrentCell = grd.Rows(R).Cells(C)
