@@ -13,7 +13,7 @@ Partial Public Class fPrg
     Private Sub RefreshNode2(ByRef n As TreeNode, ByVal cn As OleDb.OleDbConnection, ByVal buf As List(Of Byte))
 
         Dim idx, ix As Long
-        Dim sql, cmdText As String
+        Dim sql As String
         Dim c As OleDb.OleDbCommand
 
         idx = Val(GetParameter(n.Tag, "id:"))
@@ -74,7 +74,7 @@ Partial Public Class fPrg
 
         Dim node As TreeNode
         Dim nodes As New List(Of TreeNode)
-        Dim nVal, sVal, idVal, master, buf_idx As String
+        Dim sVal As String
         Dim idx, ix As Long
         Dim sql As String
 
@@ -96,10 +96,10 @@ Partial Public Class fPrg
         sql = sql & " And adv<=" & myCfgPrg.prg_adv.ToString
 
         If trw.Name.ToLower = "trw1" Then
-            sql = sql & " And view2=" & 0.ToString & " ORDER BY ord"
+            sql = sql & " And view2=0 ORDER BY ord"
         Else
             'trw2
-            sql = sql & " And view2=" & 1.ToString & " ORDER BY ord"
+            sql = sql & " And view2=1 ORDER BY ord"
         End If
 
         Dim c As New OleDb.OleDbCommand(sql, cn)
@@ -239,8 +239,7 @@ Partial Public Class fPrg
         Dim res As Integer
 
         'close com
-        Dim bRunning As Boolean = myComm.IsRunning
-        If bRunning Then
+        If myComm.IsRunning Then
             If Me.Tag <> "FORCECLOSING" Then
                 res = MsgBox(GetTXT(718, cnMain), vbOKCancel + vbInformation, myCfg.SoftwareName)
                 If res = vbCancel Then
@@ -264,9 +263,9 @@ Partial Public Class fPrg
             If Me.Tag = "FORCECLOSING" Then
                 res = MsgBox(GetTXT(723, cnMain), vbYesNo + vbQuestion, myCfg.SoftwareName)
             Else
-                ' vbOKCancel + vbAbortRetryIgnore is 1 + 2 = 3, the Yes/No/Cancel set, and the
-                ' third button, Cancel, is the default. Only Yes saves. No closes without saving.
-                res = MsgBox(GetTXT(723, cnMain), vbOKCancel + vbAbortRetryIgnore + vbQuestion + vbDefaultButton3, myCfg.SoftwareName)
+                ' Yes/No/Cancel, and the third button, Cancel, is the default. Only Yes saves. No
+                ' closes without saving.
+                res = MsgBox(GetTXT(723, cnMain), vbYesNoCancel + vbQuestion + vbDefaultButton3, myCfg.SoftwareName)
             End If
 
             Select Case res
@@ -476,7 +475,7 @@ Partial Public Class fPrg
     Private Sub LoadCdirPanels()
 
         Dim s As String = ""
-        Dim val() As String
+        Dim families() As String
         Dim mnu As ToolStripMenuItem
         Dim btn As ToolStripDropDownButton
         Dim lsw As ListView
@@ -534,36 +533,36 @@ Partial Public Class fPrg
             s = GetFieldValue("SELECT p" & iPan.ToString & " FROM impianti WHERE id=" & myComm.ID.ToString, "p" & iPan.ToString, cnMain)
             ' An empty saved list falls back to defaults for panels 1 and 2. Panels 3 and 4 then
             ' start with nothing checked.
-            val = Nothing
+            families = Nothing
             If s.Length > 0 Then
-                GetKeyWords(s, val, "")
+                GetKeyWords(s, families, "")
             Else
                 'default 
                 Select Case iPan
                     Case 1
-                        ReDim val(2)
-                        val(0) = GetObj(16)
-                        val(1) = GetObj(1)
-                        val(2) = GetObj(2)
+                        ReDim families(2)
+                        families(0) = GetObj(16)
+                        families(1) = GetObj(1)
+                        families(2) = GetObj(2)
                     Case 2
-                        ReDim val(1)
-                        val(0) = GetObj(15)
-                        val(1) = GetObj(3)
+                        ReDim families(1)
+                        families(0) = GetObj(15)
+                        families(1) = GetObj(3)
                 End Select
             End If
 
-            If btn.DropDownItems.Count > 0 And Not IsNothing(val) Then
-                For i As Integer = 0 To val.Count - 1
+            If btn.DropDownItems.Count > 0 And Not IsNothing(families) Then
+                For i As Integer = 0 To families.Count - 1
                     ' Menu items are named button name & "|" & object. Each saved object that
                     ' matches is checked and its click handler run.
-                    If btn.DropDownItems.Find(btn.Name & "|" & val(i), True).Count > 0 Then
-                        mnu = btn.DropDownItems.Find(btn.Name & "|" & val(i), True)(0)
+                    If btn.DropDownItems.Find(btn.Name & "|" & families(i), True).Count > 0 Then
+                        mnu = btn.DropDownItems.Find(btn.Name & "|" & families(i), True)(0)
                         mnu.Checked = True
                         aMNUClick(mnu)
                     End If
                 Next i
             End If
-            val = Nothing
+            families = Nothing
 
         Next iPan
 
@@ -575,7 +574,6 @@ Partial Public Class fPrg
     Private Sub SaveCdirPanels()
 
         Dim s As String = ""
-        Dim mnu As ToolStripMenuItem
         Dim btn As ToolStripDropDownButton
         Dim cmd As New OleDb.OleDbCommand("", cnMain)
 
@@ -647,9 +645,6 @@ Partial Public Class fPrg
 
     Private Sub trw1_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles trw1.AfterSelect
 
-        Dim fn As String
-        Dim s As String
-
         Me.Cursor = Cursors.WaitCursor
 
         trw1.SuspendLayout()
@@ -676,8 +671,7 @@ Partial Public Class fPrg
 
         If trw2.Tag <> "" Then
 
-            fn = Menu_CreateDB(myComm.ID, myCfg)
-            OpenConnection(fn, cnMenu)
+            OpenConnection(Menu_CreateDB(myComm.ID, myCfg), cnMenu)
 
             DB_LoadAllMenu(myComm.Prg, myCN, cnMenu)
 
@@ -699,8 +693,7 @@ Partial Public Class fPrg
             sp1.Panel2Collapsed = True
             sp2.Panel2Collapsed = True
 
-            s = GetParameter(e.Node.Tag, "id:")
-            LoadData(s, 0, myCN, grd, myComm.Prg)
+            LoadData(GetParameter(e.Node.Tag, "id:"), 0, myCN, grd, myComm.Prg)
         End If
 
         TRW2_SetMenu1()
