@@ -456,7 +456,7 @@ Public Class fAnag
 
     Private Sub txtF1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtF1.KeyPress
         ' Only Enter applies the filter. An empty box reloads every file.
-        If e.KeyChar <> Chr(13) Then Exit Sub
+        If e.KeyChar <> ChrW(Keys.Enter) Then Exit Sub
         LSW_LoadFiles(txtF1.Text)
 
     End Sub

@@ -192,7 +192,7 @@ Partial Public Class fPrg
     Private Sub grd_KeyPress(sender As Object, e As KeyPressEventArgs) Handles grd.KeyPress
 
         ' Enter opens the editor, the same as F2 and double-click.
-        If Asc(e.KeyChar) = 13 Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             EditData(grd.CurrentCell.RowIndex, grd.CurrentCell.ColumnIndex)
         End If
 
@@ -407,18 +407,18 @@ Partial Public Class fPrg
 
     End Sub
 
-    Private Sub ToolStripButton3_Click(sender As Object, e As EventArgs) Handles btnMonitorClear.Click
+    Private Sub btnMonitorClear_Click(sender As Object, e As EventArgs) Handles btnMonitorClear.Click
         RTB.Text = ""
 
     End Sub
 
-    Private Sub ToolStripButton2_Click(sender As Object, e As EventArgs) Handles btnMonitorClose.Click
+    Private Sub btnMonitorClose_Click(sender As Object, e As EventArgs) Handles btnMonitorClose.Click
         mnuLog.Checked = False
         spLog.Panel2Collapsed = True
 
     End Sub
 
-    Private Sub cmnuCopy_Click(sender As Object, e As EventArgs) Handles cmnuTrw2Copy.Click
+    Private Sub cmnuTrw2Copy_Click(sender As Object, e As EventArgs) Handles cmnuTrw2Copy.Click
         If IsNothing(trw2.SelectedNode) Then Exit Sub
 
         ' When trw2.Tag is set, the whole tree is one block whose id is trw2.Tag and whose node
@@ -435,7 +435,7 @@ Partial Public Class fPrg
 
     End Sub
 
-    Private Sub cmnuPaste_Click(sender As Object, e As EventArgs) Handles cmnuTrw2Paste.Click
+    Private Sub cmnuTrw2Paste_Click(sender As Object, e As EventArgs) Handles cmnuTrw2Paste.Click
 
         If IsNothing(trw2.SelectedNode) Then Exit Sub
         ' Pasting a block onto the node it was copied from would change nothing.
@@ -535,7 +535,7 @@ Partial Public Class fPrg
         End If
     End Sub
 
-    Private Sub cmnuNew_Click(sender As Object, e As EventArgs) Handles cmnuTrw2New.Click
+    Private Sub cmnuTrw2New_Click(sender As Object, e As EventArgs) Handles cmnuTrw2New.Click
 
         If IsNothing(trw2.SelectedNode) Then Exit Sub
 
@@ -547,7 +547,7 @@ Partial Public Class fPrg
 
     End Sub
 
-    Private Sub cmnuDel_Click(sender As Object, e As EventArgs) Handles cmnuTrw2Del.Click
+    Private Sub cmnuTrw2Del_Click(sender As Object, e As EventArgs) Handles cmnuTrw2Del.Click
 
         If IsNothing(trw2.SelectedNode) Then Exit Sub
 
