@@ -14,7 +14,6 @@ Partial Public Class fPrg
         Dim ObjI As Integer
         Dim GrpStart As Integer
         Dim lsw As ListView
-        Dim p1 As Byte
         Dim OrPosition As Boolean
         Dim Pos As List(Of Byte)
 
@@ -107,10 +106,9 @@ Partial Public Class fPrg
                     Next
                 Case 15
                     'pr ordinato per Bit
-                    p1 = myComm.Prg(0)
                     ' The size comes from pnl_obj for the panel in Prg(0). Quotes are doubled
                     ' inside the SQL literal.
-                    MaxV = CInt(GetFieldValue("SELECT maxi FROM pnl_obj WHERE obj='" & Replace(GetObj(3), "'", "''") & "' AND pnl=" & p1.ToString, "maxi", cnMain))
+                    MaxV = CInt(GetFieldValue("SELECT maxi FROM pnl_obj WHERE obj='" & Replace(GetObj(3), "'", "''") & "' AND pnl=" & myComm.Prg(0).ToString, "maxi", cnMain))
                     For P = 0 To (MaxV \ 8)
                         Pos.Add(0)
                     Next
@@ -147,9 +145,7 @@ Partial Public Class fPrg
     ''' running.
     ''' </summary>
     Private Sub SendCommand(sender As System.Object, e As System.EventArgs) Handles btnUpload.Click, btnDownload.Click, btnMem.Click, btnMemStop.Click, btnUploadStop.Click, btnDownloadStop.Click, mnuSend.Click, mnuSendNoCode.Click, mnuRec.Click, mnuMem.Click, mnuMemStop.Click, mnuSendStop.Click, mnuRecStop.Click
-        Dim P As List(Of Byte)
         If Not myComm.IsRunning Then Exit Sub
-        P = New List(Of Byte)
         Select Case sender.name
             Case btnMem.Name, mnuMem.Name                'trasne stato prg memoria
                 myComm.SetCommand(16, Nothing, sender.text)
@@ -187,8 +183,8 @@ Partial Public Class fPrg
     Private Sub ResetStato()
         If InvokeRequired Then Invoke(New MethodInvoker(AddressOf ResetStato)) : Return
         Dim lsw As ListView
-        For adesso As Integer = 1 To 4
-            Select Case adesso
+        For iPan As Integer = 1 To 4
+            Select Case iPan
                 Case 1 : lsw = lsw1
                 Case 2 : lsw = lsw2
                 Case 3 : lsw = lsw3
@@ -220,8 +216,8 @@ Partial Public Class fPrg
             Me.Invoke(New MethodInvoker(AddressOf RefreshStato))
             Exit Sub
         End If
-        For adesso As Integer = 1 To 4
-            Select Case adesso
+        For iPan As Integer = 1 To 4
+            Select Case iPan
                 Case 1 : lsw = lsw1
                 Case 2 : lsw = lsw2
                 Case 3 : lsw = lsw3
@@ -231,7 +227,7 @@ Partial Public Class fPrg
             For Each ai As Object In lsw.Items
                 ' An item that fails is skipped so the rest of the list still updates.
                 Try
-                    RefreshItem(ai, lsw.SmallImageList, myComm.Stato, CByte(myComm.Prg(0)), cnMain)
+                    RefreshItem(ai, lsw.SmallImageList, myComm.Stato, myComm.Prg(0), cnMain)
                 Catch
 
                 End Try
@@ -254,8 +250,8 @@ Partial Public Class fPrg
             Me.Invoke(New MethodInvoker(AddressOf RefreshStatoChanged))
             Exit Sub
         End If
-        For adesso As Integer = 1 To 4
-            Select Case adesso
+        For iPan As Integer = 1 To 4
+            Select Case iPan
                 Case 1 : lsw = lsw1
                 Case 2 : lsw = lsw2
                 Case 3 : lsw = lsw3
@@ -265,10 +261,10 @@ Partial Public Class fPrg
                 ' --- Cerca Ac_xx
                 lObjStr = GetObj(66) 'FAC
                 lObjStr2 = GetObj(6601) 'Ac_
-                If vIT(c).ToString.StartsWith(lObjStr) And vIT(c).ToString.Length > lObjStr2.Length Then
+                If vIT(c).StartsWith(lObjStr) And vIT(c).Length > lObjStr2.Length Then
                     Dim lObjStr4 As String = Strings.Left(vIT(c), 4)
                     lObjStr3 = GetObj(6602) 'ACStr_
-                    If vIT(c).ToString.StartsWith(lObjStr3) Then lObjStr4 = lObjStr2
+                    If vIT(c).StartsWith(lObjStr3) Then lObjStr4 = lObjStr2
                     Dim nrBox As Integer = Val(Mid(vIT(c), 5))
                     Try
                         ' A missing panel gives Nothing, and the resulting error is swallowed, so
@@ -281,10 +277,10 @@ Partial Public Class fPrg
                 ' --- Cerca Al_xx
                 lObjStr = GetObj(65) 'FAL  *** RADIOBOXES
                 lObjStr2 = GetObj(6501) 'Al_
-                If vIT(c).ToString.StartsWith(lObjStr) And vIT(c).ToString.Length > lObjStr2.Length Then
+                If vIT(c).StartsWith(lObjStr) And vIT(c).Length > lObjStr2.Length Then
                     Dim lObjStr4 As String = Strings.Left(vIT(c), 4)
                     lObjStr3 = GetObj(6502) 'AlStr_
-                    If vIT(c).ToString.StartsWith(lObjStr3) Then lObjStr4 = lObjStr2
+                    If vIT(c).StartsWith(lObjStr3) Then lObjStr4 = lObjStr2
                     Dim nrBox As Integer = Val(Mid(vIT(c), 5))
                     Try
                         RefreshStatoRadioBox(CType(flp.Controls(lObjStr & "|" & nrBox.ToString), Panel))
@@ -296,7 +292,7 @@ Partial Public Class fPrg
                 ' tried in every list.
                 Dim myit As ListViewItem = lsw.Items(vIT(c))
                 If Not (IsNothing(myit)) Then
-                    RefreshItem(myit, lsw.SmallImageList, myComm.Stato, CByte(myComm.Prg(0)), cnMain)
+                    RefreshItem(myit, lsw.SmallImageList, myComm.Stato, myComm.Prg(0), cnMain)
                     myit = Nothing
                 End If
             Next
