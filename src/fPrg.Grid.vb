@@ -3,12 +3,9 @@ Partial Public Class fPrg
 
     Private Sub LoadData_AsGrid(ByVal idP As Long, ByVal ixP As Integer, ByVal cn As OleDb.OleDbConnection, ByVal buf As List(Of Byte), ByVal g As mClasses.cGRD)
         Dim i As Integer = -1
-        Dim j As Integer = -1
         Dim r As Integer
         Dim c As Integer
-        Dim n As Integer
         Dim stSQL As String = ""
-        Dim myValue As String = ""
 
         g.Rows.Clear()
         g.Columns.Clear()
@@ -331,7 +328,7 @@ Partial Public Class fPrg
                     Dim myColor As String = GetParameter(grd.Rows(r).Cells(c).Tag, "value:")
                     CD.Color = GetColor(myColor)
                     If CD.ShowDialog() = DialogResult.OK Then
-                        txtAUX.Tag = (GetColorAsHex2(CD.Color))
+                        txtAUX.Tag = GetColorAsHex2(CD.Color)
                         txtAUX.Text = txtAUX.Tag
                         SomethingToSave = True
                     End If

@@ -90,27 +90,27 @@ Partial Public Class fPrg
         Next
         flp.Controls.Clear()
 
-        Dim ee As Boolean = False
+        Dim addBox As Boolean = False
         ' Filtering by tblcalc2 applies only when cdir_all is 0 and the record has a positive
         ' tblcalc2.
-        Dim show As Boolean = myCfgPrg.cdir_all = 0
+        Dim filter As Boolean = myCfgPrg.cdir_all = 0
         Dim cmd As New OleDbCommand("SELECT * FROM struct WHERE idH=?", myCN)
         cmd.Parameters.AddWithValue("@idH", "[cdir " & mEnvironment.GetObj(66) & " txt]")
         Dim rec As OleDbDataReader = cmd.ExecuteReader
         If rec.HasRows Then
             rec.Read()
-            If show Then
-                show = False
+            If filter Then
+                filter = False
                 If Not IsDBNull(rec("tblcalc2")) Then
-                    show = rec("tblcalc2") > 0
+                    filter = rec("tblcalc2") > 0
                 End If
             End If
             Dim txt As String = ""
             For i = 1 To rec("maxi")
-                ee = True
+                addBox = True
                 ' With filtering on, indices for which CheckCalcValue is true are left out.
-                If show Then ee = Not CheckCalcValue(i, rec("tblcalc2"), myCN, myComm.Prg)
-                If ee Then
+                If filter Then addBox = Not CheckCalcValue(i, rec("tblcalc2"), myCN, myComm.Prg)
+                If addBox Then
                     ' Two-digit index prefix, so 7 becomes "07 - ...".
                     txt = Strings.Right("00" & i.ToString, 2)
                     txt = txt & " - " & mEnvironment.Prg_GetObjTxt(i, rec("tbl"), rec("nb"), rec("sb"), rec("offset"), myComm.Prg)
@@ -122,21 +122,21 @@ Partial Public Class fPrg
         rec.Close()
         ' The same command is reused with a new idH value; family 65 decides its own filtering.
         cmd.Parameters(0).Value = "[cdir " & mEnvironment.GetObj(65) & " txt]"
-        show = myCfgPrg.cdir_all = 0
+        filter = myCfgPrg.cdir_all = 0
         rec = cmd.ExecuteReader
         If rec.HasRows Then
             rec.Read()
-            If show Then
-                show = False
+            If filter Then
+                filter = False
                 If Not IsDBNull(rec("tblcalc2")) Then
-                    show = rec("tblcalc2") > 0
+                    filter = rec("tblcalc2") > 0
                 End If
             End If
             Dim txt As String = ""
             For i = 1 To rec("maxi")
-                ee = True
-                If show Then ee = Not CheckCalcValue(i, rec("tblcalc2"), myCN, myComm.Prg)
-                If ee Then
+                addBox = True
+                If filter Then addBox = Not CheckCalcValue(i, rec("tblcalc2"), myCN, myComm.Prg)
+                If addBox Then
                     txt = Strings.Right("00" & i.ToString, 2)
                     txt = txt & " - " & mEnvironment.Prg_GetObjTxt(i, rec("tbl"), rec("nb"), rec("sb"), rec("offset"), myComm.Prg)
                     AddRadioBox(i, 65, txt)
