@@ -41,10 +41,10 @@ Module mObj
     ''' </summary>
     Function GetStatusItems(ByVal statoOld As Object, ByVal stato As List(Of Byte), ByVal pnl As Byte, ByVal cn As Data.OleDb.OleDbConnection) As List(Of String)
         GetStatusItems = New List(Of String)
-        Dim m As List(Of Object()) = Maps("", pnl, cn), a, b As Integer
+        Dim m As List(Of Object()) = Maps("", pnl, cn), lvOld, lv As Integer
         For Each r In m
             For ix As Integer = 1 To r(4)
-                If Sts(m, r(0), ix, statoOld, a) = Sts(m, r(0), ix, stato, b) And a = b Then Continue For
+                If Sts(m, r(0), ix, statoOld, lvOld) = Sts(m, r(0), ix, stato, lv) And lvOld = lv Then Continue For
                 Dim k As String = If(r(5) >= 100, GetObj(r(5) \ 100) & "|", r(0)) & ix
                 If Not GetStatusItems.Contains(k) Then GetStatusItems.Add(k)
             Next
