@@ -64,7 +64,7 @@ Public Class ArchiveTests
         Assert.True(File.Exists(Pnl("a.prg")))
     End Sub
 
-    ' fPrg e fMem sono di altre issue: qui la centrale non gestita
+    ' un programma di una centrale non gestita: messaggio 816, nessuna finestra nuova
     <Fact>
     Public Sub OpenRefusesAnotherPanel()
         Dim f = Anag("a.prg")

@@ -3,9 +3,9 @@
 Public Class EditorTests
     Inherits PrgTest
     ' tasti e doppio clic come li passa il ciclo dei messaggi (PreProcessMessage, poi WndProc)
-    Private Sub Send(ParamArray w() As Message)
-        For Each m1 In w
-            If m1.WParam <> 0 AndAlso Not Grd.PreProcessMessage(m1) Then GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Grd, {m1})
+    Private Sub Send(ParamArray msgs() As Message)
+        For Each msg In msgs
+            If msg.WParam <> 0 AndAlso Not Grd.PreProcessMessage(msg) Then GetType(Control).GetMethod("WndProc", NP).Invoke(Grd, {msg})
         Next
         Pump(150)
     End Sub
@@ -174,7 +174,7 @@ Public Class EditorTests
         Assert.Equal({0, 8}, Prg.Skip(112).Take(2).Select(Function(b) b And 8))
         Assert.Equal("Area 4 - Garage", Trw2.Nodes(3).Text)
         f.cmnuTrw2Reset.PerformClick()
-        Assert.Equal(File.ReadAllBytes(Named), Prg.ToArray)
+        Assert.Equal(File.ReadAllBytes(CasaPrg), Prg.ToArray)
         Assert.Equal(SystemColors.GrayText, Trw2.Nodes(3).ForeColor)
     End Sub
 

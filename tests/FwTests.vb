@@ -1,5 +1,5 @@
 
-' Ripristino di emergenza (fFW) dal menu, con lo stand-in della centrale su COM91 in app/t/fw
+' Ripristino di emergenza (fFW) dal menu, con lo stand-in della centrale su COM91 in app/<TESTROOT>/fw
 Public Class FwTests
     Inherits UITest
     ReadOnly Dir As String = Path.Combine(TestEnv.Root, "fw"), Bin As String = Path.Combine(Dir, "fw.bin"), Got As String = Path.Combine(Dir, "panel-fw.bin")

@@ -19,7 +19,7 @@ Public Class LinkTest
     ' a.prg (tests/casa.prg) aperto; lo stand-in ha lo stesso programma cambiato da edit
     Protected Shadows Sub Open(Optional edit As Action(Of Byte()) = Nothing, Optional args As String = "")
         Boot()
-        Dim d = Path.Combine(TestEnv.Root, "link"), b = File.ReadAllBytes(Named)
+        Dim d = Path.Combine(TestEnv.Root, "link"), b = File.ReadAllBytes(CasaPrg)
         Directory.CreateDirectory(d) : Environment.CurrentDirectory = d
         File.WriteAllBytes(Pnl("a.prg"), b) : File.Delete("panel.prg")
         edit?.Invoke(b) : File.WriteAllBytes("in.prg", b)

@@ -164,7 +164,7 @@ Public Class LiveTests
         Sel("trw1", 0, 3)
         Grd.CurrentCell = Cell(4)
         Go(f.cmnuGrdSend)
-        Till(Function() Mon("VM1.wav " & GetTXT(3100, cnMain)))
+        Till(Function() Mon("VM1.wav " & GetTXT(eTXT.NotExists, cnMain)))
         Dim d = GetAudioDir(Pnl("a.prg")), w(1500) As Byte
         Call New Random().NextBytes(w) : File.WriteAllBytes(Path.Combine(d, "VM1.wav"), w)
         Go(f.cmnuGrdSend)

@@ -67,7 +67,7 @@ Public Class MainTests
         Assert.True(Main.MdiChildren.Single Is f And Main.ActiveMdiChild Is f)
     End Sub
 
-    ' fPrg non apre ancora un programma: l'unione si prova con l'archivio
+    ' l'unione delle barre si prova con l'archivio
     <Fact>
     Public Sub MergedToolbarsOffAndOn()
         Dim f = Anag()

@@ -73,13 +73,13 @@ Public MustInherit Class PrgTest
     ' programma con i nomi (tests/casa.prg) nell'archivio, aperto dall'archivio; before dopo il primo avvio
     Protected Sub Open(Optional before As Action = Nothing)
         Boot() : before?.Invoke()
-        File.Copy(Named, Pnl("casa.prg"))
+        File.Copy(CasaPrg, Pnl("casa.prg"))
         Main.mnuAnag.PerformClick()
         Dim a As fAnag = Main.ActiveMdiChild
         a.lsw.Items("casa.prg").Selected = True : a.btnEdit.PerformClick()
         f = Main.ActiveMdiChild
     End Sub
-    Protected Function Named() As String
+    Protected Function CasaPrg() As String
         Return Path.Combine(TestEnv.Root, "..", "..", "tests", "casa.prg")
     End Function
     Protected Function M(n As String, Optional v As Object = Nothing) As Object

@@ -1,6 +1,6 @@
 ' Stand-in for the alarm panel, a device this machine lacks. It speaks cComm2's protocol (frames of src/mConst.vb)
 ' on a pseudo-terminal linked as COM<n> in a folder (Mono's SerialPort opens "COM7" as that file; run the program
-' with LD_PRELOAD=stubs/serial/libttyshim.so) and on a TCP port of 127.0.0.1 for NetConnect.
+' with LD_PRELOAD=stubs/serial/bin/libttyshim.so) and on a TCP port of 127.0.0.1 for NetConnect.
 ' It keeps a program image (byte 0 panel type, byte 1 its firmware version), a state table, an event memory and a clock.
 ' Usage: mono panel.exe <file.prg> [com=7] [dir=.] [tcp=5007] [code=] [fw=23] [codes=<from>-<to>] [slow=200]
 '   the program received is saved as <dir>/panel.prg, the firmware as <dir>/panel-fw.bin, audio as <dir>/audio-<i>-<n>.wav
