@@ -72,7 +72,7 @@ Partial Public Class fPrg
                     ix = GetParameter(trw2.SelectedNode.Tag, "ix:")
                 End If
                 LoadData(Val(idp), Val(ix), myCN, grd, myComm.Prg)
-                TRW2_SetMenu1()
+                TRW2_SetMenu()
             End If
             ' Restores the cell that was current before the reload.
             grd.CurrentCell = grd.Rows(r).Cells(c)

@@ -47,7 +47,7 @@ Partial Public Class fPrg
 
         LoadData(Val(idp), Val(ix), myCN, grd, myComm.Prg)
 
-        TRW2_SetMenu1()
+        TRW2_SetMenu()
 
         trw2.ResumeLayout()
         Cursor = Cursors.Default
@@ -56,7 +56,7 @@ Partial Public Class fPrg
 
 
     Private Sub trw2_GotFocus(sender As Object, e As EventArgs) Handles trw2.GotFocus
-        TRW2_SetMenu1()
+        TRW2_SetMenu()
 
     End Sub
 

@@ -696,7 +696,7 @@ Partial Public Class fPrg
             LoadData(GetParameter(e.Node.Tag, "id:"), 0, myCN, grd, myComm.Prg)
         End If
 
-        TRW2_SetMenu1()
+        TRW2_SetMenu()
 
         trw2.ResumeLayout()
         trw1.ResumeLayout()

@@ -216,7 +216,7 @@ Partial Public Class fPrg
 
     End Sub
 
-    Private Sub TRW2_SetMenu1()
+    Private Sub TRW2_SetMenu()
         If IsNothing(trw2.SelectedNode) Then Exit Sub
         mnuEdit.DropDown = cmnuTRW2
         ' A non-empty Tag on the tree switches to structure editing: New and Delete are shown, and
@@ -262,7 +262,7 @@ Partial Public Class fPrg
         cmnuTrw2Paste.Enabled = cmnuTrw2Copy.Enabled And sNodeTagToCopy <> ""
     End Sub
 
-    Private Sub TRW2_SetMenu2()
+    Private Sub TRW2_ResetMenu()
         cmnuTrw2New.Visible = False
         cmnuTrw2Del.Visible = False
         cmnuNewSep.Visible = False
@@ -279,7 +279,7 @@ Partial Public Class fPrg
         mnuEdit.DropDown = cmnuGRD
         grd.ContextMenuStrip = cmnuGRD
 
-        TRW2_SetMenu2()
+        TRW2_ResetMenu()
 
     End Sub
 

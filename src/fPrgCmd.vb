@@ -34,14 +34,14 @@ Public Class fPrgCmd
         cb.Visible = True
     End Sub
 
-    Private Sub ShowCommand(ByVal ix As Integer)
+    Private Sub ShowCommand(ByVal code As Integer)
 
 
         DT.Visible = False
         cmb.Visible = False
         cmb2.Visible = False
 
-        Select Case ix
+        Select Case code
             Case 15
                 DT.Value = Now
                 DT.Visible = True
