@@ -106,7 +106,7 @@ Partial Public Class fPrg
                         bb.Add(ix \ 256)
                     End If
 
-                    If cmdix = 42 Then 'download from vm
+                    If cmdix = 42 Then 'upload to vm
                         ' The local file name is the audio object name followed by ix and ".wav",
                         ' for example name & "12.wav".
                         file = IO.Path.Combine(GetAudioDir(myPrgFile), file & ix.ToString & ".wav")
@@ -119,7 +119,7 @@ Partial Public Class fPrg
                         Else
                             RTB_WriteLog(IO.Path.GetFileName(file) & " " & GetTXT(mConst.eTXT.NotExists, cnMain), Color.Red, Color.White)
                         End If
-                    Else 'upload to vm
+                    Else 'download from vm
                         myComm.SetCommand(126, bb, cmdText)
                     End If
                 End If
