@@ -17,10 +17,11 @@ Partial Public Class fPrg
 
 #Region "fPrg - Subroutine"
 
-    Private Sub OpenMemory()
-        ' Can be called from other threads; the work is moved to the UI thread.
+    Private Function OpenMemory() As Boolean
+        ' Can be called from other threads; the work is moved to the UI thread. True when the
+        ' dump was written.
         If Me.InvokeRequired Then
-            Me.Invoke(New MethodInvoker(AddressOf OpenMemory))
+            Return Me.Invoke(New Func(Of Boolean)(AddressOf OpenMemory))
         Else
             Try
                 Dim f As String = System.IO.Path.GetFileNameWithoutExtension(myPrgFile)
@@ -29,13 +30,14 @@ Partial Public Class fPrg
                 ' gives "a\b.mem", replacing any earlier dump.
                 f = System.IO.Path.Combine(IO.Path.GetDirectoryName(myPrgFile), f)
                 System.IO.File.WriteAllBytes(f, myComm.Memory.ToArray)
+                OpenMemory = True
                 mMain.OpenFile(myCpy, f, fMain, Me.Text, myPrgFile)
             Catch ex As Exception
                 ' the monitor tells that the dump was not written
                 RTB_WriteLog(ex.Message)
             End Try
         End If
-    End Sub
+    End Function
 
     Private Sub RefreshNode()
         If Me.InvokeRequired Then

@@ -307,9 +307,8 @@ Partial Public Class fPrg
                     ' The memory view is opened before the Memory buffer is cleared.
                     Case mConst.eLogId.COMPLETED
                         CmdMenuHandler()
-                        OpenMemory()
                         ' a dump that could not be written is told by OpenMemory alone
-                        If Not IO.File.Exists(IO.Path.ChangeExtension(myPrgFile, ".mem")) Then log.Text = ""
+                        If Not OpenMemory() Then log.Text = ""
                         myComm.Memory.Clear()
                     Case mConst.eLogId.COMMTEST 'TEST
                         log.Text &= log.Note

@@ -63,6 +63,7 @@ Public Class MemDownloadTests
         f.btnMem.PerformClick()
         Till(Function() Application.OpenForms.OfType(Of fMem).Any)
         Assert.True(Mon(760))
+        Till(Function() Mon(GetLogIdText(eLogId.COMPLETED)))
         Assert.Equal(Pnl("a.mem"), Application.OpenForms.OfType(Of fMem).Single.myMemFile)
         Assert.Equal(41, File.ReadAllBytes(Pnl("a.mem"))(0))
     End Sub
